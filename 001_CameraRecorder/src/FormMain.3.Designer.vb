@@ -1,0 +1,54 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmiDirect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiEnregistrer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssCameraSeparateur1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssSeparateur2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssCameraSeparateur2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblImageFin As System.Windows.Forms.Label
+    Friend WithEvents lblImageDebut As System.Windows.Forms.Label
+    Friend WithEvents flpMenuImage As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents scImage As System.Windows.Forms.SplitContainer
+    Friend WithEvents dtDateHeureJour As Syvivex.Controles.DateTimeControl
+    Friend WithEvents tsmiConnexionSystemeChronometrage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsslChronometre As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsslChronometreValeur As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tssSeparateur3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiRenomer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiFichierSeparateur2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiOutilsSeparateur2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents flpFiltrerEnregistrement As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents chkSignet As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPhotocellule As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTranspondeur As System.Windows.Forms.CheckBox
+    Friend WithEvents tsbSignetImage As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSignetSupprimer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsmiNavigation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiDebut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiReculerRapidement As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiReculer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiReculerImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiAvancerImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiAvancer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiAvancerRapidement As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiFin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssAffichageSeparateur1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiAfficherTempsEcouleNavigation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiSupprimer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiInterrogation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiAPropos As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimerInfo As System.Windows.Forms.Timer
+    Friend WithEvents tslLicence As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents tslLicenceAccordee As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents tsmiSynchronisation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiSignet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiSignetImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiSignetSupprimer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssNavigationSeparateur1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tssNavigationSeparateur2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiLecture As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiStop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimerLecture As System.Windows.Forms.Timer
+End Class
