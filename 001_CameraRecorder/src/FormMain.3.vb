@@ -70,7 +70,7 @@ Partial Public Class FormMain
         ElseIf Parametres.TrierEnregistrement.Contains("Temps") Then
             iIndexColonneTriee = dgvEnregistrementsFiltres.Columns("Temps").Index
         ElseIf Parametres.TrierEnregistrement.Contains("Transpondeur") Then
-            iIndexColonneTriee = dgvEnregistrementsFiltres.Columns("Transpondeur").Index
+            iIndexColonneTriee = dgvEnregistrementsFiltres.Columns("Numero").Index
         End If
 
         ' This only draws the header arrow; the DataGridView does not reorder rows from it.
@@ -798,7 +798,7 @@ Partial Public Class FormMain
 
         If enr IsNot Nothing Then
             Select Case _IndexColonnes(e.ColumnIndex)
-                Case ColonneType.ColonneTypeEnregistrement
+                Case EnumColonnes.Type
                     ' Only one icon fits. When several flags are set, priority is photocell, then
                     ' transponder, then bookmark, then motion detection.
                     If (enr.Flag And FichierCamera.Enregistrement.EnumFlag.Photocellule) <> 0 Then
@@ -812,13 +812,13 @@ Partial Public Class FormMain
                     Else
                         e.Value = Nothing
                     End If
-                Case ColonneType.ColonneTranspondeur
+                Case EnumColonnes.Numero
                     e.Value = enr.Transpondeur
-                Case ColonneType.ColonneDateHeure
+                Case EnumColonnes.DateHeure
                     ' In a custom format '/' and ':' are replaced by the current culture's
                     ' separators, so the display can differ from the pattern.
                     e.Value = enr.DateHeure.ToString("dd/MM/yyyy HH:mm:ss.fff")
-                Case ColonneType.ColonneTemps
+                Case EnumColonnes.Temps
                     ' Custom TimeSpan formats drop the sign and the days: 1 day 2 h 5 min shows as
                     ' 02:05:00.000. The separators need backslash escapes.
                     e.Value = FichierCamera.ObtenirTempsEcoule(enr.DateHeure).ToString("hh\:mm\:ss\.fff")

@@ -60,7 +60,7 @@ Partial Public Class FormMain
    ''' them.
    ''' </summary>
    Friend WithEvents Camera As Camera
-   Friend WithEvents Chronometre As Systeme
+   Friend WithEvents Chronometre As Syvivex.Chronometre.Systeme
    Friend WithEvents BoutonPoussoir As Controles.BoutonPoussoirRS232
 
    Private _AddressesMAC As String()
