@@ -15,8 +15,11 @@ Public Class FormAPropos
         lblLicence.Text = My.Resources.lang.LicenceAccordee & " : " & ModuleCommun.LireNomDongle()
         btOK.Text = My.Resources.lang.OK
 
-        ' Écran de démarrage : fermeture automatique après quelques secondes.
-        TimerFermeture.Enabled = Not Me.Modal
+        ' Écran de démarrage : au premier plan, fermeture automatique après quelques secondes.
+        If Not Me.Modal Then
+            Me.TopMost = True
+            TimerFermeture.Start()
+        End If
     End Sub
 
     Private Sub TimerFermeture_Tick(sender As Object, e As EventArgs) Handles TimerFermeture.Tick

@@ -12,6 +12,9 @@ Namespace My
             Me.IsSingleInstance = False
             Me.EnableVisualStyles = True
             Me.SaveMySettingsOnExit = False
+            ' FormAPropos se ferme de lui-même avant ce délai : sa fermeture (FormClosed) lance les
+            ' connexions de FormMain.
+            Me.MinimumSplashScreenDisplayTime = 5000
             Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
         End Sub
 
