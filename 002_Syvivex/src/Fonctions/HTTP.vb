@@ -286,6 +286,7 @@ Public Class HTTP
         ' Set before queuing, so TransfertEnCours is already True when Requete returns in
         ' asynchronous mode.
         _TransfertEnCours = True
+        _AnnulerTransfert = False
 
         If _Asynchrone Then
             ' WaitCallback binds to the ExecuterRequete(Object) overload; its state argument is
@@ -313,6 +314,9 @@ Public Class HTTP
         Dim FichierDonnees As FileStream = Nothing
         Dim FichierReponse As FileStream = Nothing
         Dim Reponse As StringBuilder = Nothing
+        ' One decoder for the whole body, so a UTF-8 character split across two reads stays whole.
+        Dim Decodeur As Decoder = Encoding.UTF8.GetDecoder()
+        Dim Caracteres(Encoding.UTF8.GetMaxCharCount(_TailleBuffer) - 1) As Char
         ' Created before the Try, so TransfertTerminer always receives a result carrying Url and
         ' Methode, even when the request fails early.
         Dim Resultat As New ResultatEventArgs(_Url, _Methode)
@@ -442,7 +446,7 @@ Public Class HTTP
                                 ' Si aucun fichier, initialise la variable pour la lecture en mémoire 
                                 If Reponse Is Nothing Then Reponse = New StringBuilder(Lecture)
 
-                                Reponse.Append(System.Text.Encoding.UTF8.GetString(Buffer, 0, Lecture))
+                                Reponse.Append(Caracteres, 0, Decodeur.GetChars(Buffer, 0, Lecture, Caracteres, 0))
                             Else
                                 ' Écrit la réponse dans le fichier 
                                 FichierReponse.Write(Buffer, 0, Lecture)
