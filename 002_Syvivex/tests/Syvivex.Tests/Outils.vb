@@ -32,6 +32,9 @@ Public Module Outils
     ''' Démarre une paire de pseudo-terminaux liés (socat) et attend que les deux chemins existent.
     ''' </summary>
     Public Function DemarrerPairePty(CheminA As String, CheminB As String) As Process
+        ' Arreter tue socat, qui laisse alors ses liens : un ancien lien passerait pour le nouveau.
+        IO.File.Delete(CheminA)
+        IO.File.Delete(CheminB)
         Dim Info As New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & CheminA & " pty,raw,echo=0,link=" & CheminB)
         Info.UseShellExecute = False
         Dim Socat As Process = Process.Start(Info)
