@@ -25,7 +25,7 @@ Public Class FichierCameraTests
 
     ''' <summary>Une image JPEG dont la couleur dépend de son numéro.</summary>
     Friend Shared Function Jpeg(Numero As Integer) As Byte()
-        Using Image As New Bitmap(32, 24)
+        Using Image As New Bitmap(320, 240)
             Using g As Graphics = Graphics.FromImage(Image)
                 g.Clear(Color.FromArgb(Numero * 7 Mod 256, 100, 200))
             End Using

@@ -53,7 +53,7 @@ Public Class FormMainTests
             Assert.Equal(0, Fenetre.dgvEnregistrementsFiltres.RowCount)
 
             Fenetre.tsmiPleineLargeur.PerformClick()
-            Assert.Equal(Fenetre.pbImage.Width * 100 \ 32, Fenetre.pbImage.Zoom)
+            Assert.Equal(Fenetre.pbImage.Width * 100 \ 320, Fenetre.pbImage.Zoom)
             Fenetre.tsmiTailleReelle.PerformClick()
             Assert.Equal(100, Fenetre.pbImage.Zoom)
         Finally

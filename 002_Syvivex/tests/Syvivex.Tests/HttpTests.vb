@@ -132,9 +132,9 @@ Public Class HttpTests
             Assert.Equal(New Integer() {30, 70, 100}, Etapes)
             Assert.Equal("recu", IO.File.ReadAllText(FichierReponse))
 
-            ' Seul POST envoie un corps : les données d'un PUT sont ignorées.
-            Requete.Requete("PUT", Serveur.Prefixes(0), Donnees)
-            Assert.Equal("PUT", Methode)
+            ' Seul POST envoie un corps : les données d'un DELETE sont ignorées.
+            Requete.Requete("DELETE", Serveur.Prefixes(0), Donnees)
+            Assert.Equal("DELETE", Methode)
             Assert.Empty(Recu)
         Finally
             Serveur.Close()
