@@ -36,7 +36,7 @@ Public Class FichierCameraTests
     ''' <summary>Images de Premiere à Derniere, une toutes les 100 ms depuis _Debut.</summary>
     Private Function Images(Premiere As Integer, Derniere As Integer) As Camera.ImageRecue()
         Return Enumerable.Range(Premiere, Derniere - Premiere + 1).Select(
-            Function(i) New Camera.ImageRecue With {.DateHeure = _Debut.AddMilliseconds(100 * i), .Octets = Jpeg(i)}).ToArray()
+            Function(i) New Camera.ImageRecue(_Debut.AddMilliseconds(100 * i), Jpeg(i))).ToArray()
     End Function
 
     Private Function Ouvrir(Mode As IO.FileMode) As FichierCamera

@@ -19,7 +19,7 @@ Public Class FormMainTests
         Enregistrement.Ouvrir(Fichier, IO.FileMode.Create)
         Enregistrement.Enregistrer = True
         Enregistrement.EnregistrerImagesRecues(Enumerable.Range(0, 10).Select(
-            Function(i) New Camera.ImageRecue With {.DateHeure = Debut.AddMilliseconds(100 * i), .Octets = FichierCameraTests.Jpeg(i)}).ToArray())
+            Function(i) New Camera.ImageRecue(Debut.AddMilliseconds(100 * i), FichierCameraTests.Jpeg(i))).ToArray())
         Enregistrement.ModifierSignet(Debut.AddMilliseconds(200), Flag.Signet)
         Enregistrement.ModifierSignet(Debut.AddMilliseconds(700), Flag.Signet)
         Enregistrement.Fermer()
