@@ -4,7 +4,7 @@ Public Class BoutonPoussoirTests
 
     <Fact>
     Public Sub OuvrirConnexion_AppuiPuisRelacheDuBoutonSimule()
-        Dim Socat As Process = Outils.DemarrerPairePty("/tmp/ttyBoutonTest", "/tmp/ttyBoutonSimule")
+        Dim Socat As Process = Outils.DemarrerPairePty("/tmp/ttyBoutonTest", "/tmp/ttyBoutonTestSimule")
         Dim Simule As Process = Nothing
         Dim Bouton As New BoutonPoussoirRS232
         Dim Evenements As New Collections.Concurrent.ConcurrentQueue(Of String)
@@ -12,7 +12,7 @@ Public Class BoutonPoussoirTests
         AddHandler Bouton.BoutonAppuye, Sub(s, e) Evenements.Enqueue("Appuye")
         AddHandler Bouton.BoutonRelache, Sub(s, e) Evenements.Enqueue("Relache")
         Try
-            Simule = Outils.DemarrerStandIn("boutonpoussoir", "BoutonPoussoirSimule", "/tmp/ttyBoutonSimule")
+            Simule = Outils.DemarrerStandIn("boutonpoussoir", "BoutonPoussoirSimule", "/tmp/ttyBoutonTestSimule")
             Bouton.OuvrirConnexion("/tmp/ttyBoutonTest", BoutonPoussoirRS232.EnumMode.Test)
             Assert.True(Bouton.EstConnecte)
 
