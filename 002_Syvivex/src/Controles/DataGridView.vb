@@ -79,13 +79,11 @@ Public Class DataGridView
         End Set
     End Property
 
-    ''' <summary>Avec True, toute sélection est aussitôt annulée.</summary>
+    ''' <summary>
+    ''' Options du concepteur ; le programme les laisse à False, valeur sans effet sur la grille.
+    ''' </summary>
     Public Property EmpecherSelectionCellule As Boolean
-
-    ''' <summary>Avec True, une ligne sans Tag ne reste pas sélectionnée.</summary>
     Public Property EmpecherSelectionLignesSansTag As Boolean
-
-    ''' <summary>Avec True, toute la grille est redessinée à chaque défilement.</summary>
     Public Property ForcerRafraichissement As Boolean
 
     ''' <summary>Lit un modèle de colonnes ; Nothing si le fichier n'existe pas ou ne se lit pas.</summary>
@@ -143,24 +141,6 @@ Public Class DataGridView
             e.Value = IMAGE_VIDE
             e.FormattingApplied = True
         End If
-    End Sub
-
-    Protected Overrides Sub OnSelectionChanged(e As EventArgs)
-        If EmpecherSelectionCellule AndAlso SelectedCells.Count > 0 Then
-            ClearSelection()
-            Return
-        End If
-        If EmpecherSelectionLignesSansTag Then
-            For Each Ligne As DataGridViewRow In SelectedRows.Cast(Of DataGridViewRow)().Where(Function(l) l.Tag Is Nothing).ToList()
-                Ligne.Selected = False
-            Next
-        End If
-        MyBase.OnSelectionChanged(e)
-    End Sub
-
-    Protected Overrides Sub OnScroll(e As ScrollEventArgs)
-        MyBase.OnScroll(e)
-        If ForcerRafraichissement Then Invalidate()
     End Sub
 
 End Class

@@ -11,8 +11,8 @@ Public MustInherit Class ZoneSaisie
     Inherits TextBox
 
     ''' <summary>
-    ''' Avec True, les flèches haut et bas augmentent ou diminuent de 1 le nombre sous le curseur ;
-    ''' avec False, elles gardent leur effet ordinaire.
+    ''' Option du concepteur ; le programme la laisse à False : les flèches gardent leur effet
+    ''' ordinaire.
     ''' </summary>
     Public Property InterceptArrowKeys As Boolean
 
@@ -71,11 +71,6 @@ Public MustInherit Class ZoneSaisie
             Case Keys.Delete
                 ' Suppr enlèverait des caractères du gabarit.
                 e.Handled = True
-            Case Keys.Up, Keys.Down
-                If InterceptArrowKeys Then
-                    Incrementer(If(e.KeyCode = Keys.Up, 1, -1))
-                    e.Handled = True
-                End If
         End Select
         MyBase.OnKeyDown(e)
     End Sub
@@ -83,32 +78,6 @@ Public MustInherit Class ZoneSaisie
     Protected Overrides Sub OnLeave(e As EventArgs)
         Valider()
         MyBase.OnLeave(e)
-    End Sub
-
-    ''' <summary>
-    ''' Ajoute Pas au nombre sous le curseur, sur le même nombre de chiffres, puis relit le texte :
-    ''' un résultat hors plage (ex. 60 minutes) rend la valeur précédente.
-    ''' </summary>
-    Private Sub Incrementer(Pas As Integer)
-        Dim Curseur As Integer = SelectionStart
-        Dim Debut As Integer = Curseur
-        Dim Fin As Integer = Curseur
-        While Debut > 0 AndAlso Char.IsDigit(Text(Debut - 1))
-            Debut -= 1
-        End While
-        While Fin < TextLength AndAlso Char.IsDigit(Text(Fin))
-            Fin += 1
-        End While
-
-        If Fin > Debut Then
-            Dim Nombre As Long = CLng(Text.Substring(Debut, Fin - Debut)) + Pas
-            If Nombre >= 0 Then
-                [Select](Debut, Fin - Debut)
-                SelectedText = Nombre.ToString(New String("0"c, Fin - Debut))
-                Valider()
-                [Select](Curseur, 0)
-            End If
-        End If
     End Sub
 
 End Class
