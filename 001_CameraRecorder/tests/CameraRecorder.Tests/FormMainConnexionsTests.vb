@@ -9,13 +9,11 @@ Imports Flag = CameraRecorder.FichierCamera.Enregistrement.EnumFlag
 Public Class FormMainConnexionsTests
 
     ''' <summary>Traite les messages de la fenêtre jusqu'à ce que la condition soit vraie.</summary>
-    Private Shared Function Pomper(Condition As Func(Of Boolean), Optional Delai As Integer = 15000) As Boolean
-        Dim Limite As Date = Date.Now.AddMilliseconds(Delai)
-        While Not Condition() AndAlso Date.Now < Limite
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Return Condition()
+    Private Shared Function Pomper(Condition As Func(Of Boolean)) As Boolean
+        Return Attendre(Function()
+                            Application.DoEvents()
+                            Return Condition()
+                        End Function, 15000)
     End Function
 
     ''' <summary>Les enregistrements du fichier caméra qui portent ce drapeau.</summary>
