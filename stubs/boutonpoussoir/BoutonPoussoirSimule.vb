@@ -15,7 +15,9 @@ Module Programme
     Private _Appuye As Boolean = False
 
     Sub Main(ByVal Arguments As String())
-        Dim Ligne As New IO.FileStream(Arguments(0), IO.FileMode.Open, IO.FileAccess.ReadWrite)
+        ' Sans tampon (taille 1) : un tampon commun à la lecture et à l'écriture renverrait
+        ' chaque octet deux fois.
+        Dim Ligne As New IO.FileStream(Arguments(0), IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
         _Appuye = Arguments.Length > 1 AndAlso Arguments(1) = "appuyer"
 
         Dim Echo As New Threading.Thread(Sub() Renvoyer(Ligne))

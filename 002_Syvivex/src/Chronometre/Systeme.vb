@@ -53,10 +53,14 @@ Public Class Systeme
     ''' </summary>
     Private Const DELAI_CONNEXION As Integer = 5000
     ''' <summary>
-    ''' Attente d'une lecture sur le port série (ms), après laquelle le thread de lecture vérifie
-    ''' s'il doit s'arrêter.
+    ''' Attente maximale d'une lecture sur le port série (ms) ; la lecture n'a lieu qu'une fois des
+    ''' données arrivées.
     ''' </summary>
     Private Const DELAI_LECTURE As Integer = 200
+    ''' <summary>
+    ''' Pause entre deux regards sur le port série quand rien n'est arrivé (ms).
+    ''' </summary>
+    Private Const ATTENTE_DONNEES As Integer = 10
     Private Const DEMANDE_ETAT As String = "?"
 
 #End Region
@@ -232,9 +236,17 @@ Public Class Systeme
         Dim Ligne As New Text.StringBuilder
         Dim Nombre As Integer
 
+        Dim Port As SerialPort = TryCast(_Liaison, SerialPort)
         Do Until _Arreter
             Try
-                Nombre = Flux.Read(Octets, 0, Octets.Length)
+                ' Port série : les données sont attendues sans lecture bloquante, qui sous Mono
+                ' empêche le processus de se terminer (End) ; seul ce qui est arrivé est lu.
+                If Port IsNot Nothing AndAlso Port.BytesToRead = 0 Then
+                    Thread.Sleep(ATTENTE_DONNEES)
+                    Nombre = -1
+                Else
+                    Nombre = Flux.Read(Octets, 0, Octets.Length)
+                End If
             Catch ex As TimeoutException
                 ' Port série : rien reçu pendant DELAI_LECTURE.
                 Nombre = -1

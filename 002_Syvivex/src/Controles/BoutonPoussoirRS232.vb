@@ -58,6 +58,10 @@ Public Class BoutonPoussoirRS232
     ''' Temps laissé à l'octet pour revenir, en millisecondes ; au-delà, le bouton est relâché.
     ''' </summary>
     Private Const DELAI_RETOUR As Integer = 100
+    ''' <summary>
+    ''' Pause entre deux regards sur le port pendant l'attente du retour, en millisecondes.
+    ''' </summary>
+    Private Const ATTENTE_RETOUR As Integer = 5
 
 #End Region
 
@@ -131,13 +135,14 @@ Public Class BoutonPoussoirRS232
         Try
             Do
                 _Port.Write(New Byte() {OCTET_TEST}, 0, 1)
-                Dim Appuye As Boolean
-                Try
-                    ' Un octet en retard d'un test précédent compte aussi : la boucle était fermée.
-                    Appuye = (_Port.ReadByte() = OCTET_TEST)
-                Catch ex As TimeoutException
-                    Appuye = False
-                End Try
+                ' Le retour est attendu sans lecture bloquante, qui sous Mono empêche le processus
+                ' de se terminer (End) ; l'octet n'est lu qu'une fois arrivé.
+                Dim Attente As Stopwatch = Stopwatch.StartNew()
+                While _Port.BytesToRead = 0 AndAlso Attente.ElapsedMilliseconds < DELAI_RETOUR
+                    Threading.Thread.Sleep(ATTENTE_RETOUR)
+                End While
+                ' Un octet en retard d'un test précédent compte aussi : la boucle était fermée.
+                Dim Appuye As Boolean = _Port.BytesToRead > 0 AndAlso _Port.ReadByte() = OCTET_TEST
 
                 If Appuye <> _EstAppuye Then
                     _EstAppuye = Appuye
