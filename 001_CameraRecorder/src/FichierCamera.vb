@@ -880,7 +880,6 @@ Public Class FichierCamera
                 If (IndexEnregistrement <> -1) Then
 
                     Enregistrement = _Enregistrements(IndexEnregistrement)
-                    EnregistrementsModifies.Add(Enregistrement)
 
                     ' LectureSeule covers the photocell, transponder and motion bits. Such records
                     ' are never edited. Setting a flag adds a copy carrying it, and clearing does
@@ -900,6 +899,7 @@ Public Class FichierCamera
                         EcrireEnregistrement(Enregistrement)
 
                     End If
+                    EnregistrementsModifies.Add(Enregistrement)
 
                 End If
 

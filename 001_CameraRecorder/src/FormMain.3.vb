@@ -499,6 +499,7 @@ Partial Public Class FormMain
             EcrireParametres()
         Else
             FichierCamera.DateHeureSynchronisation = savedDateSynchronisation
+            DemandeSynchronisation = False
             AfficherInfoImages()
         End If
 

@@ -291,6 +291,8 @@ Partial Class FormOptions
         '
         'dgvDifferencesTranspondeurManque
         '
+        Me.dgvDifferencesTranspondeurManque.AllowUserToAddRows = False
+        Me.dgvDifferencesTranspondeurManque.AllowUserToDeleteRows = False
         Me.dgvDifferencesTranspondeurManque.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.dgvDifferencesTranspondeurManque.BackgroundColor = System.Drawing.SystemColors.Window
         Me.dgvDifferencesTranspondeurManque.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
