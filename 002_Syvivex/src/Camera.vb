@@ -260,14 +260,6 @@ Public Class Camera
     End Sub
 
     ''' <summary>
-    ''' Demande la date/heure de la caméra ; la réponse JSON (LireDateHeure) porte
-    ''' "dateTime": "yyyy-MM-ddTHH:mm:ssZ", ou un objet "error".
-    ''' </summary>
-    Public Sub LireDateHeure()
-        Envoyer(EnumCommande.LireDateHeure, "time.cgi", "{""apiVersion"": ""1.0"", ""method"": ""getDateTimeInfo""}")
-    End Sub
-
-    ''' <summary>
     ''' Règle l'horloge de la caméra ; la réponse JSON (EcrireDateHeure) porte un objet "error" en
     ''' cas de refus.
     ''' </summary>

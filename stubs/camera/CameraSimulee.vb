@@ -5,11 +5,11 @@
 '                            basse reste immobile ; chaque image porte l'horloge de la caméra dans
 '                            un segment commentaire JPEG (UTC, "yyyy-MM-ddTHH:mm:ss.fffZ").
 '   axis-cgi/param.cgi       action=list&group=... : lignes "root.nom=valeur" (adresse MAC).
-'   axis-cgi/time.cgi        JSON getDateTimeInfo et setDateTime (qui décale l'horloge), objet
-'                            "error" avec "code" et "message" pour une demande non valable.
-'   axis-cgi/com/ptz.cgi     pan, tilt, zoom, focus, iris, brightness (et rpan... relatifs),
-'                            autofocus, autoiris : 204 ; luminosité, zoom, panoramique et
-'                            inclinaison s'appliquent à l'image.
+'   axis-cgi/time.cgi        JSON setDateTime (qui décale l'horloge), objet "error" avec "code"
+'                            et "message" pour une demande non valable.
+'   axis-cgi/com/ptz.cgi     rpan, rtilt (relatifs), zoom, focus, iris, brightness, autofocus,
+'                            autoiris : 204 ; luminosité, zoom, panoramique et inclinaison
+'                            s'appliquent à l'image.
 '   axis-cgi/opticssetup.cgi rzoom, rfocus, autofocus=perform : 204.
 ' Toute autre adresse : 404 ; identifiants faux : 401.
 ' Ligne de commande : CameraSimulee.exe <port> <utilisateur> [<mot de passe>]
@@ -27,8 +27,6 @@ Module CameraSimulee
 
     Private Const LIMITE As String = "myboundary"
     Private Const FORMAT_DATE_HEURE As String = "yyyy-MM-dd\THH:mm:ss\Z"
-    ''' <summary>Position de mise au point où l'image est nette, atteinte par l'autofocus.</summary>
-    Private Const FOCUS_NETTE As Integer = 5000
 
     ''' <summary>Paramètres listés par param.cgi.</summary>
     Private ReadOnly PARAMETRES As New Dictionary(Of String, String) From {
@@ -41,7 +39,7 @@ Module CameraSimulee
 
     ''' <summary>Réglages actuels (sous SyncLock _Reglages).</summary>
     Private ReadOnly _Reglages As New Dictionary(Of String, Integer) From {
-        {"pan", 0}, {"tilt", 0}, {"zoom", 1}, {"focus", FOCUS_NETTE}, {"iris", 5000}, {"brightness", 5000}}
+        {"pan", 0}, {"tilt", 0}, {"zoom", 1}, {"focus", 5000}, {"iris", 5000}, {"brightness", 5000}}
 
     Private _Autorisation As String
     ''' <summary>Avance de l'horloge de la caméra sur celle du PC, fixée par setDateTime.</summary>
@@ -97,7 +95,7 @@ Module CameraSimulee
                     Ecrire(Contexte, 200, Horloge(Lecteur.ReadToEnd()))
                 End Using
             Case "/axis-cgi/com/ptz.cgi"
-                Ecrire(Contexte, Regler(Requete, {"pan", "tilt", "zoom", "focus", "iris", "brightness", "rpan", "rtilt", "rzoom", "rfocus", "riris", "rbrightness", "autofocus", "autoiris"}), "")
+                Ecrire(Contexte, Regler(Requete, {"zoom", "focus", "iris", "brightness", "rpan", "rtilt", "autofocus", "autoiris"}), "")
             Case "/axis-cgi/opticssetup.cgi"
                 Ecrire(Contexte, Regler(Requete, {"rzoom", "rfocus", "autofocus"}), "")
             Case Else
@@ -121,9 +119,6 @@ Module CameraSimulee
         Dim DateHeure As DateTime
 
         Select Case Methode
-            Case "getDateTimeInfo"
-                Return "{""apiVersion"": ""1.0"", ""method"": ""getDateTimeInfo"", ""data"": {""dateTime"": """ &
-                    DateTime.UtcNow.Add(_Decalage).ToString(FORMAT_DATE_HEURE, CultureInfo.InvariantCulture) & """}}"
             Case "setDateTime"
                 If Not DateTime.TryParseExact(Regex.Match(Demande, """dateTime""\s*:\s*""([^""]*)""").Groups(1).Value, FORMAT_DATE_HEURE,
                                               CultureInfo.InvariantCulture, DateTimeStyles.AssumeUniversal Or DateTimeStyles.AdjustToUniversal, DateHeure) Then
@@ -152,11 +147,10 @@ Module CameraSimulee
 
                 If Array.IndexOf(Permis, Nom) = -1 Then Return 400
                 If Nom.StartsWith("auto") Then
-                    ' La mise au point automatique rend l'image nette, l'iris automatique revient
-                    ' à mi-ouverture.
+                    ' La mise au point et l'iris automatiques reviennent à mi-course.
                     Select Case Requete(Nom)
                         Case "on", "perform"
-                            _Reglages(Nom.Substring(4)) = If(Nom = "autofocus", FOCUS_NETTE, 5000)
+                            _Reglages(Nom.Substring(4)) = 5000
                         Case "off"
                         Case Else
                             Return 400

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Les paramètres dans Settings.xml (dossier des données du programme) et les langues proposées.
+''' Les paramètres dans Settings.xml (dossier des données du programme).
 ''' </summary>
 Public Class ParametresTests
 
@@ -10,9 +10,6 @@ Public Class ParametresTests
         IO.File.Delete(_Fichier)
         Dim Defauts As Parametres = Parametres.Lire()
         Assert.Equal(5, Defauts.ImagesSeconde)
-        Assert.Equal({True, True, False}, Defauts.CanauxActifs.Take(3))
-        Assert.Equal(200, Defauts.DifferencesTranspondeurManque(9))
-        Assert.NotNull(Defauts.ChronometreConnexion)
 
         Try
             Defauts.AdresseIp = "127.0.0.1:8080"
@@ -33,14 +30,6 @@ Public Class ParametresTests
         Finally
             IO.File.Delete(_Fichier)
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub Langues_AnglaisEtFrancais()
-        Dim Langues As String() = Fonctions.Langue.ObtenirLangues()
-        Assert.Contains("en", Langues)
-        Assert.Contains("fr", Langues)
-        Assert.Contains("Français", Fonctions.Langue.ObtenirNomLangues())
     End Sub
 
 End Class

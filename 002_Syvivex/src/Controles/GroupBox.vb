@@ -16,7 +16,10 @@ Public Class GroupBox
     Public Property Image As Image
     Public Property TextColor As Color = SystemColors.ControlText
     Public Property TextFont As Font = Control.DefaultFont
-    ''' <summary>Avec True, le titre est dessiné par TextRenderer (GDI), sinon par Graphics.DrawString.</summary>
+    ''' <summary>
+    ''' Option du concepteur ; le programme la met partout à True, et le titre est toujours dessiné
+    ''' par TextRenderer (GDI).
+    ''' </summary>
     Public Property UtiliserGDI As Boolean
 
     ''' <summary>Rend réglable depuis le concepteur le double tampon de Control (Protected).</summary>
@@ -35,12 +38,7 @@ Public Class GroupBox
     ''' </summary>
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         Dim g As Graphics = e.Graphics
-        Dim TailleTexte As Size
-        If UtiliserGDI Then
-            TailleTexte = TextRenderer.MeasureText(g, Text, TextFont)
-        Else
-            TailleTexte = Size.Ceiling(g.MeasureString(Text, TextFont))
-        End If
+        Dim TailleTexte As Size = TextRenderer.MeasureText(g, Text, TextFont)
         Dim LargeurImage As Integer = 0
         Dim HauteurTitre As Integer = TailleTexte.Height
         If Image IsNot Nothing Then
@@ -55,13 +53,7 @@ Public Class GroupBox
 
         If Image IsNot Nothing Then g.DrawImage(Image, Titre.X, (HauteurTitre - Image.Height) \ 2, Image.Width, Image.Height)
         Dim PositionTexte As New Point(Titre.X + LargeurImage, (HauteurTitre - TailleTexte.Height) \ 2)
-        If UtiliserGDI Then
-            TextRenderer.DrawText(g, Text, TextFont, PositionTexte, TextColor)
-        Else
-            Using Pinceau As New SolidBrush(TextColor)
-                g.DrawString(Text, TextFont, Pinceau, PositionTexte)
-            End Using
-        End If
+        TextRenderer.DrawText(g, Text, TextFont, PositionTexte, TextColor)
     End Sub
 
 End Class

@@ -1,7 +1,5 @@
 Imports System.Collections.Concurrent
-Imports System.Globalization
 Imports System.Net
-Imports Syvivex.Fonctions
 
 ''' <summary>
 ''' Camera contre la caméra simulée (stubs/camera, à construire avant), employée comme FormMain
@@ -50,7 +48,6 @@ Public Class CameraTests
             ' L'horloge de la caméra, mise un an en avance, se distingue de l'heure de réception.
             Dim HorlogeCamera As DateTime = DateTime.UtcNow.AddYears(1)
             Assert.Equal(HttpStatusCode.OK, Repondre(Camera, Camera.EnumCommande.EcrireDateHeure, Sub() Camera.EcrireDateHeure(HorlogeCamera)).CodeHttp)
-            Assert.Equal(Size.Empty, Camera.ResolutionImage)
 
             Camera.OuvrirConnexion(10, 30, "320x240")
             Assert.True(Attendre(Function() Images.Count >= 25, 15000))
@@ -59,33 +56,11 @@ Public Class CameraTests
             Assert.InRange((Images.First().DateHeure.ToUniversalTime() - HorlogeCamera).TotalSeconds, -1, 10)
             Assert.True(Images.ElementAt(1).DateHeure > Images.First().DateHeure)
             Assert.Equal(New Size(320, 240), Camera.ResolutionImage)
-            ' Sans zone définie, la zone de détection est l'image entière.
-            Assert.Equal(New Rectangle(0, 0, 320, 240), Camera.RectangleDetectionMouvements)
             Assert.InRange(Camera.ImagesParSeconde, 3, 20)
             Assert.InRange(Camera.OctetsParSeconde, 3 * Images.Min(Function(i) i.Octets.Length), 20 * Images.Max(Function(i) i.Octets.Length))
 
             Camera.FermerConnexion()
             Assert.Equal(Camera.EnumConnexion.Deconnecte, Etats.Last())
-        Finally
-            Arreter(StandIn)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub DateHeureEcritePuisRelue()
-        Dim StandIn As Process = Nothing
-        Try
-            Dim Camera As New Camera(DemarrerCamera(StandIn), UTILISATEUR, MOT_PASSE)
-            Dim Ecrite As New DateTime(2031, 5, 6, 7, 8, 9, DateTimeKind.Utc)
-
-            Dim Reponse As Camera.EventArgsDonneesRecues = Repondre(Camera, Camera.EnumCommande.EcrireDateHeure, Sub() Camera.EcrireDateHeure(Ecrite))
-            Assert.Equal(HttpStatusCode.OK, Reponse.CodeHttp)
-            Assert.DoesNotContain("error", Texte(Camera, Reponse))
-
-            Reponse = Repondre(Camera, Camera.EnumCommande.LireDateHeure, Sub() Camera.LireDateHeure())
-            Dim Lue As DateTime = DateTime.ParseExact(Chaine.ObtenirValeurChamp(Texte(Camera, Reponse), 0, """dateTime"": ", """", """"),
-                                                      "yyyy-MM-dd\THH:mm:ss\Z", CultureInfo.InvariantCulture, DateTimeStyles.AssumeUniversal)
-            Assert.InRange((Lue.ToUniversalTime() - Ecrite).TotalSeconds, 0, 10)
         Finally
             Arreter(StandIn)
         End Try

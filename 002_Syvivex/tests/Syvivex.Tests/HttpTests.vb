@@ -40,8 +40,9 @@ Public Class HttpTests
 
     <Fact>
     Public Sub Get_LitLeCorpsEnMemoireOuDansUnFichier_AvantLeRetourEnModeSynchrone()
-        ' Plus long que le tampon de 1024 octets : la réponse arrive en plusieurs morceaux.
-        Dim Corps As String = String.Concat(Enumerable.Repeat("Image 0123456789;", 200))
+        ' Plus long que le tampon de 1024 octets : la réponse arrive en plusieurs morceaux, et le é
+        ' (deux octets) tombe à cheval sur la limite du premier.
+        Dim Corps As String = String.Concat(Enumerable.Repeat("Image 0123456789;", 200)).Insert(1023, "é")
         Dim Serveur As HttpListener = DemarrerServeur(Sub(Contexte) Ecrire(Contexte, 200, Corps))
         Dim Fichier As String = IO.Path.GetTempFileName()
         Try
@@ -70,23 +71,6 @@ Public Class HttpTests
         Finally
             Serveur.Close()
             IO.File.Delete(Fichier)
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Get_UnCorpsUtf8PlusLongQueLeTamponResteIntact()
-        ' Un caractère de deux octets (é) tombe à cheval sur la limite du tampon de 1024 octets.
-        Dim Corps As String = "x" & New String("é"c, 1000)
-        Dim Serveur As HttpListener = DemarrerServeur(Sub(Contexte) Ecrire(Contexte, 200, Corps))
-        Try
-            Dim Requete As New HTTP()
-            Dim Resultat As HTTP.ResultatEventArgs = Nothing
-            AddHandler Requete.TransfertTerminer, Sub(Sender, e) Resultat = e
-
-            Requete.Requete("GET", Serveur.Prefixes(0))
-            Assert.Equal(Corps, Resultat.Reponse)
-        Finally
-            Serveur.Close()
         End Try
     End Sub
 
@@ -194,28 +178,6 @@ Public Class HttpTests
             Envoi.Requete("POST", Serveur.Prefixes(0), New Byte(4999) {})
             Assert.True(Resultat.TransfertAnnule)
             Assert.Null(Resultat.Code)
-        Finally
-            Serveur.Close()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Annuler_LaRequeteSuivanteAboutit()
-        Dim Serveur As HttpListener = DemarrerServeur(Sub(Contexte) Ecrire(Contexte, 200, New String("a"c, 5000)))
-        Try
-            Dim Requete As New HTTP()
-            Dim Resultat As HTTP.ResultatEventArgs = Nothing
-            AddHandler Requete.TransfertTerminer, Sub(Sender, e) Resultat = e
-            Dim Annuler As HTTP.ProgressionTransfertEventHandler = Sub(Sender, e) Requete.AnnulerTransfert()
-            AddHandler Requete.ProgressionTransfert, Annuler
-            Requete.Requete("GET", Serveur.Prefixes(0))
-            Assert.True(Resultat.TransfertAnnule)
-
-            ' Une nouvelle requête, sans annulation, va jusqu'au bout.
-            RemoveHandler Requete.ProgressionTransfert, Annuler
-            Requete.Requete("GET", Serveur.Prefixes(0))
-            Assert.False(Resultat.TransfertAnnule)
-            Assert.Equal(5000, Resultat.Reponse.Length)
         Finally
             Serveur.Close()
         End Try

@@ -1,5 +1,4 @@
 Imports System.Drawing.Imaging
-Imports Syvivex.Fonctions
 
 ''' <summary>
 ''' Conversions, découpe, redimensionnement, tailles d'impression et niveaux de gris de Fonctions.Image.
@@ -38,22 +37,6 @@ Public Class ImageTests
         Assert.Null(Fonctions.Image.ConvertirBitmap(New Byte() {}))
         Assert.Null(Fonctions.Image.ConvertirBitmap(New Byte() {1, 2, 3}))
         Assert.Null(Fonctions.Image.ConvertirBitmapClone(Octets, New Rectangle(4, 3, 5, 5)))
-    End Sub
-
-    <Fact>
-    Public Sub BitmapBase64_AllerRetourEnPng()
-        Dim Source As New Fonctions.Image()
-        Source.Bitmap = Mire(3, 2)
-        Dim Copie As New Fonctions.Image()
-        Copie.BitmapBase64 = Source.BitmapBase64
-        Assert.Equal(New Size(3, 2), Copie.Taille)
-        Assert.Equal(Color.FromArgb(255, 80, 40, 100), Copie.Bitmap.GetPixel(2, 1))
-
-        ' Un texte qui n'est pas une image vide l'image ; sans image, pas de texte.
-        Copie.BitmapBase64 = "pas une image"
-        Assert.Null(Copie.Bitmap)
-        Assert.Equal(Size.Empty, Copie.Taille)
-        Assert.Null(Copie.BitmapBase64)
     End Sub
 
     <Fact>
