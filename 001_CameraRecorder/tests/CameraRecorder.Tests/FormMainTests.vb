@@ -2,26 +2,30 @@ Imports Flag = CameraRecorder.FichierCamera.Enregistrement.EnumFlag
 
 ''' <summary>
 ''' La fenêtre principale (instance par défaut, comme au démarrage du programme) ouverte sous Xvfb
-''' sur un fichier caméra enregistré, nommé dans Settings.xml.
+''' sur un fichier caméra enregistré, nommé dans Settings.xml : dix images à 10 images par seconde
+''' depuis _Debut, un signet sur la 3e et un sur la 8e.
 ''' </summary>
-Public Class FormMainTests
+Partial Public Class FormMainTests
+    Implements IDisposable
 
-    <Fact>
-    Public Sub FormMain_ParcourtUnFichierEnregistre()
-        Dim Dossier As String = IO.Path.Combine(IO.Path.GetTempPath(), "FormMainTests" & Guid.NewGuid().ToString("N"))
-        Dim Fichier As String = IO.Path.Combine(Dossier, "course.cam")
-        Dim Reglages As String = IO.Path.Combine(Fonctions.Fichier.ObtenirRepertoireData(), "Settings.xml")
-        Dim Debut As New Date(2026, 12, 15, 10, 0, 0)
-        IO.Directory.CreateDirectory(Dossier)
+    Private ReadOnly _Dossier As String = IO.Path.Combine(IO.Path.GetTempPath(), "FormMainTests" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _Reglages As String = IO.Path.Combine(Fonctions.Fichier.ObtenirRepertoireData(), "Settings.xml")
+    Private ReadOnly _Debut As New Date(2026, 12, 15, 10, 0, 0)
+    Private ReadOnly _Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+    Private ReadOnly _Fenetre As FormMain
 
-        ' Dix images à 10 images par seconde, un signet sur la 3e et un sur la 8e.
+    Public Sub New()
+        Dim Fichier As String = IO.Path.Combine(_Dossier, "course.cam")
+        IO.Directory.CreateDirectory(_Dossier)
+        LibererPrincipale()
+
         Dim Enregistrement As New FichierCamera
         Enregistrement.Ouvrir(Fichier, IO.FileMode.Create)
         Enregistrement.Enregistrer = True
         Enregistrement.EnregistrerImagesRecues(Enumerable.Range(0, 10).Select(
-            Function(i) New Camera.ImageRecue(Debut.AddMilliseconds(100 * i), FichierCameraTests.Jpeg(i))).ToArray())
-        Enregistrement.ModifierSignet(Debut.AddMilliseconds(200), Flag.Signet)
-        Enregistrement.ModifierSignet(Debut.AddMilliseconds(700), Flag.Signet)
+            Function(i) New Camera.ImageRecue(_Debut.AddMilliseconds(100 * i), FichierCameraTests.Jpeg(i))).ToArray())
+        Enregistrement.ModifierSignet(_Debut.AddMilliseconds(200), Flag.Signet)
+        Enregistrement.ModifierSignet(_Debut.AddMilliseconds(700), Flag.Signet)
         Enregistrement.Fermer()
 
         Dim Reglage As Parametres = Parametres.Lire()
@@ -29,40 +33,79 @@ Public Class FormMainTests
         Reglage.FiltrerEnregistrement = Flag.Tout
         Parametres.Ecrire(Reglage)
 
-        Dim Fenetre As FormMain = Global.CameraRecorder.My.MyProject.Forms.FormMain
-        Try
-            Fenetre.Show()
-            Application.DoEvents()
+        _Fenetre = Principale
+        _Fenetre.Show()
+        Application.DoEvents()
+    End Sub
 
-            ' Le fichier nommé dans les paramètres est ouvert sur sa dernière image.
-            Assert.Equal(2, Fenetre.dgvEnregistrementsFiltres.RowCount)
-            Assert.Equal(10, Fenetre.tbIndexImage.Value)
-            Assert.Equal(10, Fenetre.Recherche.Index)
-            Assert.NotNull(Fenetre.pbImage.Image)
+    Public Sub Dispose() Implements IDisposable.Dispose
+        LibererPrincipale()
+        Threading.Thread.CurrentThread.CurrentUICulture = _Culture
+        IO.Directory.Delete(_Dossier, True)
+    End Sub
 
-            Fenetre.btDebut.PerformClick()
-            Fenetre.tsmiAvancerImage.PerformClick()
-            Assert.Equal(2, Fenetre.Recherche.Index)
-            Assert.Equal(Debut.AddMilliseconds(100), Fenetre.dtDateHeureJour.Value)
+    <Fact>
+    Public Sub FormMain_ParcourtUnFichierEnregistre()
+        ' Le fichier nommé dans les paramètres est ouvert sur sa dernière image.
+        Assert.Equal(2, _Fenetre.dgvEnregistrementsFiltres.RowCount)
+        Assert.Equal(10, _Fenetre.tbIndexImage.Value)
+        Assert.Equal(10, _Fenetre.Recherche.Index)
+        Assert.NotNull(_Fenetre.pbImage.Image)
 
-            ' Une ligne de la liste affiche son image.
-            Fenetre.dgvEnregistrementsFiltres.Rows(1).Selected = True
-            Assert.Equal(8, Fenetre.Recherche.Index)
+        _Fenetre.btDebut.PerformClick()
+        _Fenetre.tsmiAvancerImage.PerformClick()
+        Assert.Equal(2, _Fenetre.Recherche.Index)
+        Assert.Equal(_Debut.AddMilliseconds(100), _Fenetre.dtDateHeureJour.Value)
 
-            Fenetre.chkSignet.Checked = False
-            Assert.Equal(0, Fenetre.dgvEnregistrementsFiltres.RowCount)
+        ' Une ligne de la liste affiche son image.
+        _Fenetre.dgvEnregistrementsFiltres.Rows(1).Selected = True
+        Assert.Equal(8, _Fenetre.Recherche.Index)
 
-            Fenetre.tsmiPleineLargeur.PerformClick()
-            Assert.Equal(Fenetre.pbImage.Width * 100 \ 320, Fenetre.pbImage.Zoom)
-            Fenetre.tsmiTailleReelle.PerformClick()
-            Assert.Equal(100, Fenetre.pbImage.Zoom)
-        Finally
-            Fenetre.Dispose()
-            Global.CameraRecorder.My.MyProject.Forms.FormMain = Nothing
-            Global.CameraRecorder.My.MyProject.Forms.FormAPropos = Nothing
-            IO.File.Delete(Reglages)
-            IO.Directory.Delete(Dossier, True)
-        End Try
+        _Fenetre.chkSignet.Checked = False
+        Assert.Equal(0, _Fenetre.dgvEnregistrementsFiltres.RowCount)
+
+        _Fenetre.tsmiPleineLargeur.PerformClick()
+        Assert.Equal(_Fenetre.pbImage.Width * 100 \ 320, _Fenetre.pbImage.Zoom)
+        _Fenetre.tsmiTailleReelle.PerformClick()
+        Assert.Equal(100, _Fenetre.pbImage.Zoom)
+    End Sub
+
+    <Fact>
+    Public Sub Options_OKEnregistreLesValeursSaisies_AnnulerNon()
+        Dialoguer(Of FormOptions)(AddressOf _Fenetre.tsmiOptions.PerformClick,
+                                  Sub(Options)
+                                      Options.numAvantDetection.Value = 700
+                                      Options.chkEnregistrementTranspondeur.Checked = False
+                                      Options.btOK.PerformClick()
+                                  End Sub)
+        Assert.Equal(700, _Fenetre.Parametres.MemoireTamponAvantPassage)
+        Assert.False(_Fenetre.Parametres.EnregistrementTranspondeur)
+        ' Le canal 10 garde son délai.
+        Assert.Equal(200, _Fenetre.Parametres.DifferencesTranspondeurManque(9))
+        Assert.Equal(700, _Fenetre.FichierCamera.MemoireTamponAvantPassage)
+        Assert.Equal(700, Parametres.Lire().MemoireTamponAvantPassage)
+
+        Dialoguer(Of FormOptions)(AddressOf _Fenetre.tsmiOptions.PerformClick,
+                                  Sub(Options)
+                                      Options.numAvantDetection.Value = 300
+                                      Options.btAnnuler.PerformClick()
+                                  End Sub)
+        Assert.Equal(700, _Fenetre.Parametres.MemoireTamponAvantPassage)
+    End Sub
+
+    <Fact>
+    Public Sub Quitter_OuiEnregistreLesParametresEtLesColonnes_NonGardeLaFenetre()
+        Dim Colonnes As String = IO.Path.Combine(Fonctions.Fichier.ObtenirRepertoireData(), "ColumnsTemplate.xml")
+        IO.File.Delete(_Reglages)
+
+        RepondreMessage(AddressOf _Fenetre.tsmiQuitter.PerformClick, "No")
+        Assert.True(_Fenetre.Visible)
+        Assert.False(IO.File.Exists(_Reglages))
+
+        RepondreMessage(AddressOf _Fenetre.tsmiQuitter.PerformClick, "Yes")
+        Assert.True(_Fenetre.IsDisposed)
+        Assert.Equal(IO.Path.Combine(_Dossier, "course.cam"), Parametres.Lire().FichierCamera)
+        Assert.True(IO.File.Exists(Colonnes))
     End Sub
 
 End Class
