@@ -183,6 +183,22 @@ Public Class FichierCameraTests
     End Sub
 
     <Fact>
+    Public Sub SignetSurLImageDUnPassage_AussitotParmiLesFiltres()
+        Dim Fichier As FichierCamera = Ouvrir(IO.FileMode.Create)
+        Fichier.EnregistrerDetectionSystemeChronometrage = True
+        Fichier.EnregistrerImagesRecues(Images(0, 5))
+        Fichier.EnregistrerMemoireTampon(_Debut.AddMilliseconds(300), 42, Flag.Transpondeur)
+        Fichier.EnregistrerImagesRecues(Images(6, 20))
+        Fichier.Filtre = Flag.Transpondeur
+        Dim Passage As Date = Fichier(0).DateHeure
+
+        Fichier.Filtre = Flag.Signet
+        Fichier.ModifierSignet(Passage, Flag.Signet)
+        Assert.Equal(1, Fichier.NombreEnregistrementsFiltres)
+        Assert.Equal(Flag.Signet, CType(Fichier(0).Flag, Flag))
+    End Sub
+
+    <Fact>
     Public Sub IndexCorrompu_Refuse()
         IO.File.WriteAllBytes(_Fichier, New Byte(29) {})
         Assert.Throws(Of IO.InvalidDataException)(Sub() _Camera.Ouvrir(_Fichier, IO.FileMode.OpenOrCreate))

@@ -108,4 +108,55 @@ Partial Public Class FormMainTests
         Assert.True(IO.File.Exists(Colonnes))
     End Sub
 
+    <Fact>
+    Public Sub Langue_LeFrancaisChangeLesMenusEtLesParametres()
+        Dim Francais As ToolStripItem = _Fenetre.tsmiLangue.DropDownItems.Cast(Of ToolStripItem)().Single(Function(Item) CStr(Item.Tag) = "fr")
+        Francais.PerformClick()
+        Assert.Equal("Fichier", _Fenetre.tsmiFichier.Text)
+        Assert.Equal("fr", _Fenetre.Parametres.Langue)
+        Assert.Equal("fr", Parametres.Lire().Langue)
+    End Sub
+
+    <Fact>
+    Public Sub Lecture_AvanceJusquALaDerniereImage_StopLArrete()
+        _Fenetre.btDebut.PerformClick()
+        _Fenetre.tsmiLecture.PerformClick()
+        Assert.True(Pomper(Function() _Fenetre.Recherche.Index >= 3))
+        _Fenetre.tsmiStop.PerformClick()
+        Dim Index As Integer = _Fenetre.Recherche.Index
+        Pomper(Function() False, 500)
+        Assert.Equal(Index, _Fenetre.Recherche.Index)
+
+        _Fenetre.tsmiLecture.PerformClick()
+        Assert.True(Pomper(Function() Not _Fenetre.tsmiLecture.Checked))
+        Assert.Equal(10, _Fenetre.Recherche.Index)
+    End Sub
+
+    <Fact>
+    Public Sub DateOuTempsEcouleTape_AfficheLImageLaPlusProche()
+        ' 10:00:00.430 : l'image de 400 ms, la 5e.
+        Taper(_Fenetre.dtDateHeureJour, "15122026100000430")
+        Assert.Equal(5, _Fenetre.Recherche.Index)
+        ' 0,68 s après la synchronisation (la première image) : la 8e.
+        Taper(_Fenetre.tsTempsEcoule, "0000000680")
+        Assert.Equal(8, _Fenetre.Recherche.Index)
+        ' Le 31 février n'existe pas : l'image affichée reste.
+        Taper(_Fenetre.dtDateHeureJour, "31022026100000100")
+        Assert.Equal(8, _Fenetre.Recherche.Index)
+    End Sub
+
+    <Fact>
+    Public Sub ModesDEnregistrement_ReglentLeFichierCameraEtLesParametres()
+        _Fenetre.tsmiEnContinu.PerformClick()
+        _Fenetre.tsmiDetectionSystemeChronometrage.PerformClick()
+        _Fenetre.tsmiDetectionMouvement.PerformClick()
+        With _Fenetre.Parametres
+            Assert.Equal({False, True, True}, {.EnregistrerEnContinu, .EnregistrerDetectionSystemeChronometrage, .EnregistrerDetectionMouvement})
+        End With
+        With _Fenetre.FichierCamera
+            Assert.Equal({False, True, True}, {.EnregistrerEnContinu, .EnregistrerDetectionSystemeChronometrage, .EnregistrerDetectionMouvement})
+        End With
+        Assert.True(_Fenetre.Camera.ActiverDetectionMouvements)
+    End Sub
+
 End Class
