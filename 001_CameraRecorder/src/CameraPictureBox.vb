@@ -248,6 +248,7 @@ Public Class CameraPictureBox
     End Sub
 
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
         ' A drag starts only when the press lands on an edge grip.
         If Cursor <> Cursors.Default Then
             _PositionClicGauche = e.Location
@@ -255,6 +256,7 @@ Public Class CameraPictureBox
     End Sub
 
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
         _PositionClicGauche = Nothing
         _DeplacementSegment = EnumSegment.Aucun
 

@@ -288,6 +288,8 @@ Public Class FichierCamera
             End If
 
         Catch ex As Exception
+            ' Nothing stays open on a file that cannot be read.
+            Fermer()
             Throw
         End Try
 
@@ -339,23 +341,29 @@ Public Class FichierCamera
                 Dim EnregistrementMemoireTampon As New List(Of EnregistrementMemoireTampon)(_EnregistrementMemoireTampon.ToArray())
 
                 Fermer()
-                ' File.Move throws if the destination exists, so any files already at the new name
-                ' are removed first.
-                IO.File.Delete(Fichier)
-                IO.File.Delete(IO.Path.ChangeExtension(Fichier, EXTENSION_FICHIER_IMAGE))
+                Try
+                    ' File.Move throws if the destination exists, so any files already at the new
+                    ' name are removed first.
+                    IO.File.Delete(Fichier)
+                    IO.File.Delete(IO.Path.ChangeExtension(Fichier, EXTENSION_FICHIER_IMAGE))
 
-                IO.File.Move(FichierIndexAvant, Fichier)
-                IO.File.Move(FichierImageAvant, IO.Path.ChangeExtension(Fichier, EXTENSION_FICHIER_IMAGE))
-
-                Ouvrir(Fichier, IO.FileMode.OpenOrCreate)
-                _Enregistrer = EnregistrerAvant
-                _ImagesMemoireTampon.AddRange(ImagesMemoireTampon)
-                _EnregistrementMemoireTampon.AddRange(EnregistrementMemoireTampon)
+                    IO.File.Move(FichierIndexAvant, Fichier)
+                    IO.File.Move(FichierImageAvant, IO.Path.ChangeExtension(Fichier, EXTENSION_FICHIER_IMAGE))
+                Catch
+                    ' A locked or unreachable destination leaves the files under their old name:
+                    ' they are reopened there below, then the error goes to the caller.
+                    Fichier = FichierIndexAvant
+                    Throw
+                Finally
+                    Ouvrir(Fichier, IO.FileMode.OpenOrCreate)
+                    _Enregistrer = EnregistrerAvant
+                    _ImagesMemoireTampon.AddRange(ImagesMemoireTampon)
+                    _EnregistrementMemoireTampon.AddRange(EnregistrementMemoireTampon)
+                End Try
 
             End If
         Catch ex As Exception
-            ' If a delete or move fails, the exception is only logged and the object stays closed.
-            FormMain.EcrireException(ex, False)
+            Throw
         End Try
 
     End Sub
@@ -941,6 +949,9 @@ Public Class FichierCamera
                         Index -= 1
                     End If
                 End If
+            ElseIf (Index < 0) Then
+                ' An exact search that finds no record answers -1, as an empty file does.
+                Index = -1
             End If
 
             ' The nearest-neighbour step can pick the header at 0 when DateHeure is before the

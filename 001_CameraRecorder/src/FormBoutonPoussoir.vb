@@ -3,7 +3,8 @@ Imports System.Threading
 
 ''' <summary>
 ''' Réglage du bouton poussoir (Outils > Bouton poussoir) : activation et port série, avec un test
-''' du bouton. FormMain ferme la connexion du bouton avant d'afficher ce dialogue et la rouvre sur OK.
+''' du bouton. FormMain ferme la connexion du bouton avant d'afficher ce dialogue et la rouvre
+''' ensuite, sur OK comme sur Annuler.
 ''' </summary>
 Public Class FormBoutonPoussoir
 

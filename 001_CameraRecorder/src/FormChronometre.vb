@@ -3,7 +3,7 @@ Imports Syvivex.Chronometre
 
 ''' <summary>
 ''' Outils > Système de chronométrage : la connexion au chronomètre et les canaux actifs. FormMain
-''' ferme sa connexion avant d'afficher la fenêtre, puis enregistre et rouvre sur OK.
+''' ferme sa connexion avant d'afficher la fenêtre, enregistre sur OK, puis la rouvre dans les deux cas.
 ''' </summary>
 Public Class FormChronometre
 

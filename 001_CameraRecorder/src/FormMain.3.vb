@@ -258,8 +258,13 @@ Partial Public Class FormMain
         SaveFileDialog.FileName = Parametres.FichierCamera
 
         If SaveFileDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            Parametres.FichierCamera = SaveFileDialog.FileName
-            FichierCamera.Renomer(SaveFileDialog.FileName)
+            Try
+                ' The settings take the new name only once the files carry it.
+                FichierCamera.Renomer(SaveFileDialog.FileName)
+                Parametres.FichierCamera = SaveFileDialog.FileName
+            Catch ex As Exception
+                EcrireException(ex, True)
+            End Try
             AfficherInfoFichier()
         End If
     End Sub
@@ -302,9 +307,9 @@ Partial Public Class FormMain
         Dim frmBoutonPoussoir As New FormBoutonPoussoir
         If frmBoutonPoussoir.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             EcrireParametres()
-
-            OuvrirConnexionBoutonPoussoir()
         End If
+        ' Reopened after Cancel too, with the unchanged settings.
+        OuvrirConnexionBoutonPoussoir()
         frmBoutonPoussoir.Close()
         frmBoutonPoussoir.Dispose()
     End Sub
@@ -315,9 +320,9 @@ Partial Public Class FormMain
         Dim frmChronometre As New FormChronometre
         If frmChronometre.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             EcrireParametres()
-
-            OuvrirConnexionChronometre()
         End If
+        ' Reopened after Cancel too, with the unchanged settings.
+        OuvrirConnexionChronometre()
         frmChronometre.Close()
         frmChronometre.Dispose()
     End Sub
@@ -435,14 +440,15 @@ Partial Public Class FormMain
         Dim i As Integer
         Dim fichier As String
         Dim texteHaut As String, texteBas As String
-        Dim g As Graphics
-        Dim bmp As Bitmap
+        Dim g As Graphics = Nothing
+        Dim bmp As Bitmap = Nothing
+        Dim erreur As Exception = Nothing
 
         If FolderBrowserDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim indexLignesSelectionnees As Integer() = dgvEnregistrementsFiltres.ObtenirIndexLignesSelectionnees()
             For i = 0 To indexLignesSelectionnees.Length - 1
                 ' A frame that fails is skipped and the loop carries on with the next selected
-                ' row.
+                ' row; the last error is shown once the loop ends.
                 Try
                     Dim enr As FichierCamera.Enregistrement = FichierCamera(indexLignesSelectionnees(i))
 
@@ -468,21 +474,23 @@ Partial Public Class FormMain
 
                             'Créer le fichier
                             bmp.Save(fichier)
-
-                            If g IsNot Nothing Then
-                                g.Dispose()
-                                g = Nothing
-                            End If
-
-                            If bmp IsNot Nothing Then
-                                bmp.Dispose()
-                                bmp = Nothing
-                            End If
                         End If
                     End If
                 Catch ex As Exception
+                    erreur = ex
+                Finally
+                    If g IsNot Nothing Then
+                        g.Dispose()
+                        g = Nothing
+                    End If
+
+                    If bmp IsNot Nothing Then
+                        bmp.Dispose()
+                        bmp = Nothing
+                    End If
                 End Try
             Next
+            If erreur IsNot Nothing Then EcrireException(erreur, True)
         End If
     End Sub
 

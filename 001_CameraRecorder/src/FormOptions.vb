@@ -132,8 +132,8 @@ Public Class FormOptions
                 End If
             Next
 
-            ' Rounding the fraction to two places keeps only whole percents: 12.34 becomes 0.12.
-            .NiveauMouvement = CSng(Math.Round(numNiveauMouvement.Value / 100, 2))
+            ' Rounding the fraction to four places keeps the box's two decimals: 12.34 becomes 0.1234.
+            .NiveauMouvement = CSng(Math.Round(numNiveauMouvement.Value / 100, 4))
             .DifferencePixel = CInt(numDifferencePixel.Value)
             .MemoireTamponAvantPassage = CInt(numAvantDetection.Value)
             .MemoireTamponApresPassage = CInt(numApresDetection.Value)

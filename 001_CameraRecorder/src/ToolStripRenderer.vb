@@ -26,7 +26,8 @@ Public Class ToolStripRenderer
         MyBase.OnRenderSplitButtonBackground(e)
         ' Alpha 100 of 255 makes the fill about 40% opaque.
         Dim MonPinceau = New SolidBrush(Color.FromArgb(100, Color.Red))
-        e.Graphics.FillRectangle(MonPinceau, e.Item.Bounds)
+        ' The item's graphics start at its own top-left corner.
+        e.Graphics.FillRectangle(MonPinceau, New Rectangle(Point.Empty, e.Item.Size))
         MonPinceau.Dispose()
     End Sub
 

@@ -7,8 +7,11 @@ Partial Public Class Installer
 
     Private Sub Rule_AfterInstall(sender As Object, e As InstallEventArgs)
 
+#If DEBUG Then
+        ' A debug build waits here for a debugger to attach; a release build runs unattended.
         Dim deb As String = Process.GetCurrentProcess().Id
         MessageBox.Show("Attente debugger... Processus=" & deb, "Debug")
+#End If
 
         Dim processFW As New Process
         processFW.StartInfo.FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe")
@@ -96,11 +99,13 @@ Partial Public Class Installer
                 processFW.StartInfo.Arguments = "start """ & myName & """"
                 processFW.Start()
                 processFW.WaitForExit()
-                processFW.Dispose()
             Catch ex As Exception
-
+                ' Without its service the installation has failed: the error goes to the installer,
+                ' which rolls it back.
+                Throw New InstallException(ex.Message, ex)
             End Try
         End If
+        processFW.Dispose()
 
     End Sub
 

@@ -96,6 +96,10 @@ Public Class FichierCameraTests
         Assert.Equal(2, Fichier.NombreEnregistrementsFiltres)
         Assert.Equal(_Debut.AddMilliseconds(400), Fichier(1).DateHeure)
 
+        ' Une date sans enregistrement ne change rien.
+        Fichier.ModifierSignet(_Debut.AddMilliseconds(250), Flag.Signet)
+        Assert.Equal(2, Fichier.NombreEnregistrementsFiltres)
+
         Fichier.SupprimerSignets({_Debut.AddMilliseconds(400)})
         Fichier.Fermer()
         Fichier.Ouvrir(_Fichier, IO.FileMode.Open)
@@ -176,6 +180,14 @@ Public Class FichierCameraTests
         Assert.False(IO.File.Exists(_Fichier))
         Assert.True(IO.File.Exists(IO.Path.ChangeExtension(Nouveau, ".dat")))
 
+        ' Vers un dossier absent : l'erreur remonte, le fichier reste ouvert sous son nom et enregistre.
+        Assert.ThrowsAny(Of IO.IOException)(Sub() Fichier.Renomer(IO.Path.Combine(_Dossier, "absent", "x.cam")))
+        Assert.True(Fichier.EstOuvert)
+        Assert.True(Fichier.Enregistrer)
+        Fichier.EnregistrerImagesRecues(Images(3, 3))
+        Assert.Equal(4, Fichier.NombreImages)
+        Assert.True(IO.File.Exists(Nouveau))
+
         Fichier.Supprimer()
         Assert.False(Fichier.EstOuvert)
         Assert.False(IO.File.Exists(Nouveau))
@@ -202,6 +214,7 @@ Public Class FichierCameraTests
     Public Sub IndexCorrompu_Refuse()
         IO.File.WriteAllBytes(_Fichier, New Byte(29) {})
         Assert.Throws(Of IO.InvalidDataException)(Sub() _Camera.Ouvrir(_Fichier, IO.FileMode.OpenOrCreate))
+        Assert.False(_Camera.EstOuvert)
     End Sub
 
 End Class

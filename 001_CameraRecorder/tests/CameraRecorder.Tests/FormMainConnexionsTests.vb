@@ -141,6 +141,11 @@ Public Class FormMainConnexionsTests
         Assert.Equal("640x480", Parametres.Lire().Resolution)
         Assert.True(Pomper(Function() _Fenetre.pbImage.Image IsNot Nothing AndAlso _Fenetre.pbImage.Image.Size = New Size(640, 480)))
 
+        ' Annuler laisse le bouton connecté.
+        Dialoguer(Of FormBoutonPoussoir)(AddressOf _Fenetre.tsmiConnexionBoutonPoussoir.PerformClick,
+                                         Sub(Dialogue) Dialogue.btAnnuler.PerformClick())
+        Assert.True(_Fenetre.BoutonPoussoir.EstConnecte)
+
         Dialoguer(Of FormBoutonPoussoir)(AddressOf _Fenetre.tsmiConnexionBoutonPoussoir.PerformClick,
                                          Sub(Dialogue)
                                              Dialogue.chkActiver.Checked = False
@@ -153,6 +158,11 @@ Public Class FormMainConnexionsTests
 
     <Fact>
     Public Sub SystemeChronometrage_TesterDitSiLeChronometreRepond_OKEnregistreLesChamps()
+        ' Annuler laisse le chronomètre connecté.
+        Dialoguer(Of FormChronometre)(AddressOf _Fenetre.tsmiConnexionSystemeChronometrage.PerformClick,
+                                      Sub(Dialogue) Dialogue.btAnnuler.PerformClick())
+        Assert.True(Pomper(Function() _Fenetre.Chronometre.Connexion = Syvivex.Chronometre.Systeme.EnumConnexion.Connecte))
+
         Dialoguer(Of FormChronometre)(AddressOf _Fenetre.tsmiConnexionSystemeChronometrage.PerformClick,
                                       Sub(Dialogue)
                                           Assert.StartsWith(Lang.MessageChronometreDetecte & vbCrLf,

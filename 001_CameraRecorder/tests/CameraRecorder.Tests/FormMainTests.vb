@@ -64,6 +64,13 @@ Partial Public Class FormMainTests
         _Fenetre.chkSignet.Checked = False
         Assert.Equal(0, _Fenetre.dgvEnregistrementsFiltres.RowCount)
 
+        ' L'image rend les clics à qui s'y abonne.
+        Dim Souris As New List(Of String)
+        AddHandler _Fenetre.pbImage.MouseDown, Sub() Souris.Add("appui")
+        AddHandler _Fenetre.pbImage.MouseUp, Sub() Souris.Add("relache")
+        Cliquer(_Fenetre.pbImage, New Point(10, 10))
+        Assert.Equal({"appui", "relache"}, Souris)
+
         _Fenetre.tsmiPleineLargeur.PerformClick()
         Assert.Equal(_Fenetre.pbImage.Width * 100 \ 320, _Fenetre.pbImage.Zoom)
         _Fenetre.tsmiTailleReelle.PerformClick()

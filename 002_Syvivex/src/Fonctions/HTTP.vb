@@ -154,8 +154,8 @@ Public Class HTTP
             ' only steps of 10 are reported: 0.437 gives 0.4, which gives 40.
             Dim ValeurTampon As Integer = CInt(Math.Round(Valeur, 1) * 100I)
 
-            ' The event fires only on a change. Because the field starts at 0, a 0% step is never
-            ' reported.
+            ' The event fires only on a change. Because the field starts each request at 0, a 0%
+            ' step is never reported.
             If _Progression <> ValeurTampon Then
                 _Progression = ValeurTampon
                 RaiseEvent ProgressionTransfert(Me, New ProgressionEventArgs(_Progression))
@@ -287,6 +287,7 @@ Public Class HTTP
         ' asynchronous mode.
         _TransfertEnCours = True
         _AnnulerTransfert = False
+        _Progression = 0
 
         If _Asynchrone Then
             ' WaitCallback binds to the ExecuterRequete(Object) overload; its state argument is

@@ -191,6 +191,8 @@ Namespace Fonctions
                     ' A Bitmap read from a stream needs that stream for its lifetime. This copy is
                     ' independent of the stream, which is disposed at End Using.
                     ImageNouvelle = New Bitmap(ImageOriginale)
+                    ' The copy keeps the image's resolution, where the image gives one.
+                    If ImageOriginale.HorizontalResolution > 0 Then ImageNouvelle.SetResolution(ImageOriginale.HorizontalResolution, ImageOriginale.VerticalResolution)
 
                     ImageOriginale.Dispose()
                 End Using
@@ -257,6 +259,8 @@ Namespace Fonctions
                 ' Copying and then disposing the original releases the file lock, so the file can
                 ' be overwritten while the image is in use.
                 ImageNouvelle = New Bitmap(ImageOriginale)
+                ' The copy keeps the file's resolution, where the file gives one.
+                If ImageOriginale.HorizontalResolution > 0 Then ImageNouvelle.SetResolution(ImageOriginale.HorizontalResolution, ImageOriginale.VerticalResolution)
             End If
         Catch ex As Exception
             TraceApp.Ecrire(ex)
@@ -378,11 +382,11 @@ Namespace Fonctions
         End If
 
         ' ImageCopier = Nouvelle image redimensionner
-        ImageCopie = New Bitmap(Dimension.Width, Dimension.Height, Bitmap.PixelFormat)
+        ' Graphics.FromImage throws for indexed pixel formats, such as an 8-bit GIF, so such an
+        ' image is copied in 32 bits.
+        ImageCopie = New Bitmap(Dimension.Width, Dimension.Height, If((Bitmap.PixelFormat And PixelFormat.Indexed) <> 0, PixelFormat.Format32bppArgb, Bitmap.PixelFormat))
         ' Redimensionne l'image transparente
         If System.Drawing.Image.GetPixelFormatSize(Bitmap.PixelFormat) = 32 Then ImageCopie.MakeTransparent()
-        ' Graphics.FromImage throws for indexed pixel formats, such as an 8-bit GIF, because the
-        ' copy keeps the source format.
         Crayon = Graphics.FromImage(ImageCopie)
         ' Déclare le mode d'interpolation
         Crayon.InterpolationMode = Interpolation

@@ -12,6 +12,8 @@ Public Class SerialiserBinary
             _Binary.Serialize(_Stream, Objet)
         Catch ex As Exception
             Call TraceApp.Ecrire(ex)
+            ' The file may be cut short: the caller must know that the save failed.
+            Throw
         Finally
             If _Stream IsNot Nothing Then _Stream.Close()
         End Try
@@ -26,6 +28,8 @@ Public Class SerialiserBinary
             _Binary.Serialize(_Stream, Objet)
         Catch ex As Exception
             Call TraceApp.Ecrire(ex)
+            ' Nothing rather than the bytes written before the failure.
+            Return Nothing
         Finally
             If _Stream IsNot Nothing Then _Stream.Close()
         End Try

@@ -62,6 +62,8 @@ Public Class SerialiserXml
             _XmlSerialiser.Serialize(_XMLWriter, Objet, _Namespace)
         Catch ex As Exception
             Call TraceApp.Ecrire(ex)
+            ' Nothing rather than no stream or the bytes written before the failure.
+            Return Nothing
         Finally
             If _XMLWriter IsNot Nothing Then _XMLWriter.Close()
             If _Stream IsNot Nothing Then _Stream.Close()
@@ -89,7 +91,7 @@ Public Class SerialiserXml
         If File.Exists(Fichier) = True Then
             Try
                 _XMLSerialiser = New XmlSerializer(TypeObjet, NouveauxAttributsXml)
-                _Stream = New FileStream(Fichier, FileMode.Open)
+                _Stream = New FileStream(Fichier, FileMode.Open, FileAccess.Read)
                 _XmlReader = XmlReader.Create(_Stream, Options)
                 _Objet = _XMLSerialiser.Deserialize(_XmlReader)
             Catch ex As Exception

@@ -163,12 +163,18 @@ Public Class HttpTests
             ' Annulé au premier pas de progression du téléchargement : le code est là, pas le corps.
             Dim Telechargement As New HTTP()
             Dim Resultat As HTTP.ResultatEventArgs = Nothing
-            AddHandler Telechargement.ProgressionTransfert, Sub(Sender, e) Telechargement.AnnulerTransfert()
+            Dim Annuler As Boolean = True
+            AddHandler Telechargement.ProgressionTransfert, Sub(Sender, e) If Annuler Then Telechargement.AnnulerTransfert()
             AddHandler Telechargement.TransfertTerminer, Sub(Sender, e) Resultat = e
             Telechargement.Requete("GET", Serveur.Prefixes(0))
             Assert.True(Resultat.TransfertAnnule)
             Assert.Equal(HttpStatusCode.OK, Resultat.Code)
             Assert.Equal("", Resultat.Reponse)
+            ' La requête suivante du même client va jusqu'au bout.
+            Annuler = False
+            Telechargement.Requete("GET", Serveur.Prefixes(0))
+            Assert.False(Resultat.TransfertAnnule)
+            Assert.Equal(5000, Resultat.Reponse.Length)
 
             ' Annulé au premier pas de l'envoi : aucune réponse n'est lue.
             Dim Envoi As New HTTP()

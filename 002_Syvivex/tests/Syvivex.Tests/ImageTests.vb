@@ -37,6 +37,15 @@ Public Class ImageTests
         Assert.Null(Fonctions.Image.ConvertirBitmap(New Byte() {}))
         Assert.Null(Fonctions.Image.ConvertirBitmap(New Byte() {1, 2, 3}))
         Assert.Null(Fonctions.Image.ConvertirBitmapClone(Octets, New Rectangle(4, 3, 5, 5)))
+
+        ' Un JPEG à 300 DPI (densité de son en-tête JFIF) garde sa résolution, en octets comme par fichier.
+        Dim Jpeg As Byte() = Fonctions.Image.ConvertirByte(Mire(5, 4), ImageFormat.Jpeg)
+        Jpeg(13) = 1 : Jpeg(14) = 1 : Jpeg(15) = 44 : Jpeg(16) = 1 : Jpeg(17) = 44
+        Assert.Equal(300.0F, Fonctions.Image.ConvertirBitmap(Jpeg).HorizontalResolution)
+        Dim Fichier As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllBytes(Fichier, Jpeg)
+        Assert.Equal(300.0F, Fonctions.Image.Lire(Fichier).HorizontalResolution)
+        IO.File.Delete(Fichier)
     End Sub
 
     <Fact>
@@ -45,6 +54,8 @@ Public Class ImageTests
         Assert.Equal(New Size(5, 10), Fonctions.Image.Redimensionner(Mire(20, 40), New Size(10, 10)).Size)
         Assert.Equal(New Size(8, 6), Fonctions.Image.Redimensionner(Mire(8, 6), New Size(100, 100)).Size)
         Assert.Equal(New Size(100, 50), Fonctions.Image.Redimensionner(Mire(8, 6), New Size(100, 50), False).Size)
+        ' Une image à palette (GIF 8 bits) aussi.
+        Assert.Equal(New Size(10, 5), Fonctions.Image.Redimensionner(New Bitmap(40, 20, PixelFormat.Format8bppIndexed), New Size(10, 10)).Size)
     End Sub
 
     <Fact>

@@ -33,6 +33,12 @@ Public Class SerialiseursTests
             SerialiserXml.Ecrire(Fichier, Fiche())
             VerifierFiche(SerialiserXml.Lire(Fichier, GetType(FicheEssai)))
             VerifierFiche(SerialiserXml.Lire(SerialiserXml.Ecrire(Fiche()), GetType(FicheEssai)))
+            ' Lu aussi quand un autre le tient ouvert en lecture seule.
+            Using Lecteur As New IO.FileStream(Fichier, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+                VerifierFiche(SerialiserXml.Lire(Fichier, GetType(FicheEssai)))
+            End Using
+            ' Un type que XmlSerializer refuse donne Nothing.
+            Assert.Null(SerialiserXml.Ecrire(New Dictionary(Of String, Integer)))
 
             IO.File.WriteAllText(Fichier, "pas du XML")
             Assert.Null(SerialiserXml.Lire(Fichier, GetType(FicheEssai)))
@@ -49,6 +55,10 @@ Public Class SerialiseursTests
             SerialiserBinary.Ecrire(Fichier, Fiche())
             VerifierFiche(SerialiserBinary.Lire(Fichier))
             VerifierFiche(SerialiserBinary.Lire(SerialiserBinary.Ecrire(Fiche())))
+            ' Un objet non sérialisable au milieu : Nothing en octets, une erreur pour le fichier.
+            Dim Melange As Object() = {Fiche(), New Threading.ManualResetEvent(False)}
+            Assert.Null(SerialiserBinary.Ecrire(Melange))
+            Assert.Throws(Of Runtime.Serialization.SerializationException)(Sub() SerialiserBinary.Ecrire(Fichier, Melange))
 
             IO.File.WriteAllText(Fichier, "pas du binaire")
             Assert.Null(SerialiserBinary.Lire(Fichier))
