@@ -1,9 +1,27 @@
+Imports System.ComponentModel
 Imports System.Configuration.Install
 Imports System.Diagnostics
 Imports System.Windows.Forms
 
-Partial Public Class Installer
+<RunInstaller(True)>
+Public Class Installer
     Inherits System.Configuration.Install.Installer
+
+    Public Sub New()
+        MyBase.New()
+
+        AddHandler AfterInstall, AddressOf Rule_AfterInstall
+    End Sub
+
+    ''' <summary>
+    ''' Écrit le programme du service de décodage (APP9), contenu dans les ressources de la
+    ''' bibliothèque, dans le fichier.
+    ''' </summary>
+    Private Sub EcrireData(ByVal Fichier As IO.Stream)
+        Using Ressource As IO.Stream = GetType(Installer).Assembly.GetManifestResourceStream("Syvivex.MyDecoder.bin")
+            Ressource.CopyTo(Fichier)
+        End Using
+    End Sub
 
     Private Sub Rule_AfterInstall(sender As Object, e As InstallEventArgs)
 

@@ -11,7 +11,6 @@ Imports AForge.Vision.Motion
 Imports System.Threading
 
 Partial Public Class FormMain
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Trier les enregistrements

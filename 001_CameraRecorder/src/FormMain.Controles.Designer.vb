@@ -1,6 +1,51 @@
 Partial Class FormMain
-    Inherits System.Windows.Forms.Form
 
+    Friend WithEvents msMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents tsmiFichier As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiNouveau As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiOuvrir As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiFichierSeparateur1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiQuitter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiOutils As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiConnexionCamera As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiOutilsSeparateur1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiLangue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsMenu As System.Windows.Forms.ToolStrip
+    Friend WithEvents tssSeparateur1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbZoomArriere As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbZoomAvant As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tstZoom As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ssConnexion As System.Windows.Forms.StatusStrip
+    Friend WithEvents tsTempsEcoule As Syvivex.Controles.TimeSpanControl
+    Friend WithEvents pbImage As CameraRecorder.CameraPictureBox
+    Friend WithEvents tsddbZoom As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents cmsAffichageZoom As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmiTailleReelle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiImageEntiere As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiPleineLargeur As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiPleineHauteur As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents tsslCamera As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsslCameraValeur As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Timer1s As System.Windows.Forms.Timer
+    Friend WithEvents tsbDirect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents pImage As System.Windows.Forms.Panel
+    Friend WithEvents btReculer As System.Windows.Forms.Button
+    Friend WithEvents btReculerRapidement As System.Windows.Forms.Button
+    Friend WithEvents btDebut As System.Windows.Forms.Button
+    Friend WithEvents btFin As System.Windows.Forms.Button
+    Friend WithEvents btAvancerRapidement As System.Windows.Forms.Button
+    Friend WithEvents btAvancer As System.Windows.Forms.Button
+    Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents tbIndexImage As System.Windows.Forms.TrackBar
+    Friend WithEvents tsbSignet As System.Windows.Forms.ToolStripButton
+    Friend WithEvents dgvEnregistrementsFiltres As Syvivex.Controles.DataGridView
+    Friend WithEvents SaveFileDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents tsmiAffichage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiZoom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiZoomAvant As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiZoomArriere As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCamera As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiDirect As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsmiEnregistrer As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tssCameraSeparateur1 As System.Windows.Forms.ToolStripSeparator

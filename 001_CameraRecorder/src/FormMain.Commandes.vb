@@ -5,7 +5,6 @@ Imports Syvivex
 Imports CameraRecorder.FichierCamera.Recherche
 
 Partial Public Class FormMain
-    Inherits Form
 
 #Region "Méthodes privées"
 

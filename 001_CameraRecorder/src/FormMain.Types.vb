@@ -1,7 +1,6 @@
 Imports Syvivex
 
 Partial Public Class FormMain
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Members take the values 0 to 3 in declaration order, so reordering or inserting a member

@@ -5,7 +5,6 @@ Imports System.IO
 Imports Syvivex
 
 Partial Public Class FormMain
-    Inherits Form
 
 #Region "Déclarations"
     Private Const OFFSET_X As Integer = 10

@@ -1,7 +1,6 @@
 Imports CameraRecorder.My.Resources
 
 Partial Public Class FormMain
-    Inherits System.Windows.Forms.Form
 
 #Region "VARIABLES MEMBRES"
 
