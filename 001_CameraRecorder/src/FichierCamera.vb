@@ -204,7 +204,7 @@ Public Class FichierCamera
         End Get
     End Property
 
-    Default Public ReadOnly Property EnregitrementFiltre(ByVal Index As Integer) As Enregistrement
+    Default Public ReadOnly Property EnregistrementFiltre(ByVal Index As Integer) As Enregistrement
         Get
             ' Returns Nothing past the end instead of throwing.
             If (Index < _EnregistrementsFiltres.Count) Then
@@ -407,7 +407,7 @@ Public Class FichierCamera
                 Dim DateHeureApres As DateTime
 
                 Dim Index As Integer
-                Dim IndexPremiereImageApres As Integer = -1
+                Dim IndexDerniereImageAvant As Integer = -1
                 Dim IndexImageMemoireTampon As Integer
 
                 ' Finds the last buffered image older than 5 s before the first new image. The
@@ -415,12 +415,12 @@ Public Class FichierCamera
                 ' happens in batches. The image found is kept as the oldest one.
                 For IndexImageMemoireTampon = 0 To _ImagesMemoireTampon.Count - 1
                     If (_ImagesMemoireTampon(IndexImageMemoireTampon).DateHeure < DateHeure) Then
-                        IndexPremiereImageApres = IndexImageMemoireTampon
+                        IndexDerniereImageAvant = IndexImageMemoireTampon
                     Else
-                        If (IndexPremiereImageApres = -1) Then
+                        If (IndexDerniereImageAvant = -1) Then
                             Exit For
-                        ElseIf (_ImagesMemoireTampon(IndexPremiereImageApres).DateHeure.Subtract(_ImagesMemoireTampon(0).DateHeure).TotalSeconds >= 1) Then
-                            _ImagesMemoireTampon.RemoveRange(0, IndexPremiereImageApres)
+                        ElseIf (_ImagesMemoireTampon(IndexDerniereImageAvant).DateHeure.Subtract(_ImagesMemoireTampon(0).DateHeure).TotalSeconds >= 1) Then
+                            _ImagesMemoireTampon.RemoveRange(0, IndexDerniereImageAvant)
                         End If
                         Exit For
                     End If
@@ -668,19 +668,19 @@ Public Class FichierCamera
     ''' </summary>
     Private Function CopierEnregistrement(ByVal Index As Integer, ByVal DateHeure As DateTime) As Enregistrement
 
-        Dim Nanosecondes As Integer
-        Dim NanosecondesAjoutees As Integer = 0
+        Dim IndexEnregistrement As Integer
+        Dim TicksAjoutes As Integer = 0
 
         CopierEnregistrement = New Enregistrement(DateHeure, _Enregistrements(Index).TailleImage, _Enregistrements(Index).PositionImage)
-        For Nanosecondes = Index To _Enregistrements.Count - 1
-            If (_Enregistrements(Nanosecondes).DateHeure.Ticks - CopierEnregistrement.DateHeure.Ticks >= TimeSpan.TicksPerMillisecond) Then
+        For IndexEnregistrement = Index To _Enregistrements.Count - 1
+            If (_Enregistrements(IndexEnregistrement).DateHeure.Ticks - CopierEnregistrement.DateHeure.Ticks >= TimeSpan.TicksPerMillisecond) Then
                 Exit For
             Else
-                NanosecondesAjoutees += 1
+                TicksAjoutes += 1
             End If
         Next
-        If (NanosecondesAjoutees <> 0) Then
-            CopierEnregistrement.DateHeure = CopierEnregistrement.DateHeure.AddTicks(NanosecondesAjoutees)
+        If (TicksAjoutes <> 0) Then
+            CopierEnregistrement.DateHeure = CopierEnregistrement.DateHeure.AddTicks(TicksAjoutes)
         End If
 
     End Function

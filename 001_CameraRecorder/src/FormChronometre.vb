@@ -35,7 +35,7 @@ Public Class FormChronometre
         For Each Protocole As Systeme.EnumProtocole In [Enum].GetValues(GetType(Systeme.EnumProtocole))
             cbProtocole.Items.Add(Protocole)
         Next
-        dgvCanauxActifs.RowCount = Parametres.NB_CANNAUX
+        dgvCanauxActifs.RowCount = Parametres.NB_CANAUX
     End Sub
 
     Private Sub AfficherTexteCulture()
@@ -53,7 +53,7 @@ Public Class FormChronometre
         lblCanauxActifs.Text = My.Resources.lang.CanauxActifs & " :"
         cCanal.HeaderText = My.Resources.lang.Canaux
         cActif.HeaderText = My.Resources.lang.Activer
-        For I = 0 To Parametres.NB_CANNAUX - 1
+        For I = 0 To Parametres.NB_CANAUX - 1
             dgvCanauxActifs.Rows(I).Cells(cCanal.Index).Value = My.Resources.lang.Canal & " " & (I + 1).ToString
         Next
 
@@ -76,7 +76,7 @@ Public Class FormChronometre
             cbProtocole.SelectedItem = .Protocole
             chkTempsCourseHeureJour.Checked = .TempsCourseHeureJour
         End With
-        For I = 0 To Parametres.NB_CANNAUX - 1
+        For I = 0 To Parametres.NB_CANAUX - 1
             dgvCanauxActifs.Rows(I).Cells(cActif.Index).Value = FormMain.Parametres.CanauxActifs(I)
         Next
     End Sub
@@ -101,7 +101,7 @@ Public Class FormChronometre
         FormMain.Parametres.ChronometreConnexion = LireConnexion()
         ' Une case cochée à l'instant est encore en édition.
         dgvCanauxActifs.EndEdit()
-        For I = 0 To Parametres.NB_CANNAUX - 1
+        For I = 0 To Parametres.NB_CANAUX - 1
             FormMain.Parametres.CanauxActifs(I) = CBool(dgvCanauxActifs.Rows(I).Cells(cActif.Index).Value)
         Next
     End Sub

@@ -323,8 +323,6 @@ Partial Public Class FormMain
 
     Private Sub AfficherTexteCulture()
 
-        Dim lListe As New List(Of Syvivex.Controles.IntItem)
-
         AfficherTitre()
         tsmiFichier.Text = lang.Fichier
         tsmiNouveau.Text = lang.Nouveau

@@ -169,7 +169,7 @@ Public Class FormOptions
         ActiverDifferenceTranspondeurManque()
     End Sub
 
-    Private Sub chkAlertePhotoCelluleDetectionMouvements_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnregistrementPhotoCelulleManque.CheckedChanged
+    Private Sub chkEnregistrementPhotoCelulleManque_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnregistrementPhotoCelulleManque.CheckedChanged
         ActiverPhotoCellule()
     End Sub
 
@@ -178,11 +178,11 @@ Public Class FormOptions
         ActiverDifferenceTranspondeurManque()
     End Sub
 
-    Private Sub chkAlerteTranspondeurDetectionMouvements_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnregistrementTranspondeurManque.CheckedChanged
+    Private Sub chkEnregistrementTranspondeurManque_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnregistrementTranspondeurManque.CheckedChanged
         ActiverTranspondeur()
     End Sub
 
-    Private Sub chkEnregistrementTranspondeurManque_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnregistrementDifferencesTranspondeurManque.CheckedChanged
+    Private Sub chkEnregistrementDifferencesTranspondeurManque_CheckedChanged(sender As Object, e As EventArgs) Handles chkEnregistrementDifferencesTranspondeurManque.CheckedChanged
         ActiverDifferenceTranspondeurManque()
     End Sub
 

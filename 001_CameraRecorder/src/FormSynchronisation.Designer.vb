@@ -25,7 +25,7 @@ Partial Class FormSynchronisation
         Me.components = New System.ComponentModel.Container()
         Me.btAnnuler = New System.Windows.Forms.Button()
         Me.btOK = New System.Windows.Forms.Button()
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.TimerDateHeure = New System.Windows.Forms.Timer(Me.components)
         Me.gbSynchronisation = New Syvivex.Controles.GroupBox()
         Me.lblSynchronisationImageAffichee = New System.Windows.Forms.Label()
         Me.btSynchronisationImageAffichee = New System.Windows.Forms.Button()
@@ -68,9 +68,9 @@ Partial Class FormSynchronisation
         Me.btOK.Text = "btOK"
         Me.btOK.UseVisualStyleBackColor = True
         '
-        'Timer1
+        'TimerDateHeure
         '
-        Me.Timer1.Enabled = True
+        Me.TimerDateHeure.Enabled = True
         '
         'gbSynchronisation
         '
@@ -299,7 +299,7 @@ Partial Class FormSynchronisation
     Friend WithEvents lblDateHeure As Label
     Friend WithEvents lblSynchronisationManuelle As Label
     Friend WithEvents lblTempsEcouleValeur As Label
-    Friend WithEvents Timer1 As Timer
+    Friend WithEvents TimerDateHeure As Timer
     Friend WithEvents tsSynchronisationManuelle As Syvivex.Controles.TimeSpanControl
     Friend WithEvents btSynchronisationManuelle As Button
     Friend WithEvents lblSynchronisationPassageCellule As Label

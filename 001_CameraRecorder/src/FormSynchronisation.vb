@@ -113,7 +113,7 @@ Partial Public Class FormSynchronisation
 
     End Sub
 
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+    Private Sub TimerDateHeure_Tick(sender As Object, e As EventArgs) Handles TimerDateHeure.Tick
 
         AfficherDateHeure()
 

@@ -14,7 +14,7 @@ Imports Syvivex
     ''' Sizes both per-channel arrays. Changing it resizes arrays loaded from existing files on the
     ''' next read.
     ''' </summary>
-    Public Const NB_CANNAUX As Integer = 10
+    Public Const NB_CANAUX As Integer = 10
 
     Public Langue As String
     Public FichierCamera As String
@@ -30,7 +30,7 @@ Imports Syvivex
     Public AfficherTempsEcouleSurImage As Boolean
     Public AfficherDateHeureSurImage As Boolean
     Public ChronometreConnexion As Chronometre.Connexion
-    Private _CanauxActifs As Boolean() = New Boolean(NB_CANNAUX - 1) {}
+    Private _CanauxActifs As Boolean() = New Boolean(NB_CANAUX - 1) {}
     Public ActiverBoutonPoussoir As Boolean
     Public PortSerieBoutonPoussoir As String
     Public EnregistrerEnContinu As Boolean
@@ -42,7 +42,7 @@ Imports Syvivex
     Public EnregistrementTranspondeur As Boolean
     Public EnregistrementTranspondeurManque As Integer
     Public EnregistrementDifferencesTranspondeurManque As Boolean
-    Private _DifferencesTranspondeurManque As Integer() = New Integer(NB_CANNAUX - 1) {}
+    Private _DifferencesTranspondeurManque As Integer() = New Integer(NB_CANAUX - 1) {}
     Public NiveauMouvement As Single
     Public DifferencePixel As Integer
     Public MemoireTamponAvantPassage As Integer
@@ -59,11 +59,11 @@ Imports Syvivex
         End Get
         Set(value As Boolean())
             _CanauxActifs = value
-            ' A file saved with a different channel count is brought to exactly NB_CANNAUX entries
+            ' A file saved with a different channel count is brought to exactly NB_CANAUX entries
             ' here. Extra entries are dropped and missing ones start False. After a resize the
             ' property no longer holds the caller's array.
-            If _CanauxActifs.Length <> NB_CANNAUX Then
-                ReDim Preserve _CanauxActifs(NB_CANNAUX - 1)
+            If _CanauxActifs.Length <> NB_CANAUX Then
+                ReDim Preserve _CanauxActifs(NB_CANAUX - 1)
             End If
         End Set
     End Property
@@ -76,8 +76,8 @@ Imports Syvivex
             _DifferencesTranspondeurManque = value
             ' Same resizing rule as CanauxActifs. Added channels get a delay of 0, not the 200 set
             ' in the constructor.
-            If _DifferencesTranspondeurManque.Length <> NB_CANNAUX Then
-                ReDim Preserve _DifferencesTranspondeurManque(NB_CANNAUX - 1)
+            If _DifferencesTranspondeurManque.Length <> NB_CANAUX Then
+                ReDim Preserve _DifferencesTranspondeurManque(NB_CANAUX - 1)
             End If
         End Set
     End Property
@@ -124,7 +124,7 @@ Imports Syvivex
         Me.EnregistrementTranspondeurManque = 200
         Me.EnregistrementDifferencesTranspondeurManque = False
         ' Every channel starts with the same 200 delay as the global transponder setting.
-        For i As Integer = 0 To NB_CANNAUX - 1
+        For i As Integer = 0 To NB_CANAUX - 1
             Me._DifferencesTranspondeurManque(i) = 200
         Next
 

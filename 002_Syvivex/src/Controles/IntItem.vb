@@ -1,8 +1,0 @@
-Namespace Controles
-''' <summary>
-''' Élément de liste déroulante.
-''' </summary>
-Public Class IntItem
-
-End Class
-End Namespace
