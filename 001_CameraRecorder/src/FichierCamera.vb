@@ -893,7 +893,7 @@ Public Class FichierCamera
                     ' are never edited. Setting a flag adds a copy carrying it, and clearing does
                     ' nothing.
                     If ((Enregistrement.Flag And Enregistrement.EnumFlag.LectureSeule) <> 0) Then
-                        If (Flag <> 0) Then
+                        If (Flag <> Enregistrement.EnumFlag.Aucun) Then
 
                             Enregistrement = CopierEnregistrement(IndexEnregistrement, _Enregistrements(IndexEnregistrement).DateHeure)
                             Enregistrement.Flag = Flag

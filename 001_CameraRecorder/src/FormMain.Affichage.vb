@@ -389,10 +389,10 @@ Partial Public Class FormMain
 
             ' The date is on the bottom line and the elapsed time on the line above it.
             Y = CInt(Image.Height - Taille.Height)
-            If Parametres.AfficherDateHeureSurImage Then g.DrawString(DateHeure, Font, BrushText, 10, Y)
+            If Parametres.AfficherDateHeureSurImage Then g.DrawString(DateHeure, Font, BrushText, OFFSET_X, Y)
 
             Y = CInt(Y - Taille.Height)
-            If Parametres.AfficherTempsEcouleSurImage Then g.DrawString(TempsEcoule, Font, BrushText, 10, Y)
+            If Parametres.AfficherTempsEcouleSurImage Then g.DrawString(TempsEcoule, Font, BrushText, OFFSET_X, Y)
 
             If Font IsNot Nothing Then
                 Font.Dispose()

@@ -39,22 +39,23 @@ Partial Public Class FormMain
 
             ' Tri à effectuer
             Select Case _IndexColonnes(e.ColumnIndex)
-                ' _IndexColonnes maps grid columns to record fields. Columns 1 and 2 both sort on
-                ' DateHeure.
-                Case 1, 2
+                ' _IndexColonnes maps grid columns to record fields. The DateHeure and Temps columns
+                ' both sort on DateHeure.
+                Case EnumColonnes.DateHeure, EnumColonnes.Temps
                     If dgvEnregistrementsFiltres.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                         Parametres.TrierEnregistrement = "DateHeure ASC"
                     Else
                         Parametres.TrierEnregistrement = "DateHeure DESC"
                     End If
-                Case 3
+                Case EnumColonnes.Numero
                     If dgvEnregistrementsFiltres.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
                         Parametres.TrierEnregistrement = "Transpondeur ASC"
                     Else
                         Parametres.TrierEnregistrement = "Transpondeur DESC"
                     End If
-                ' Column 0 leaves the sort string as it was, even though its glyph changes above.
-                Case 0
+                ' The Type column leaves the sort string as it was, even though its glyph changes
+                ' above.
+                Case EnumColonnes.Type
             End Select
 
             ' Mise à jour de l'affichage
@@ -543,7 +544,6 @@ Partial Public Class FormMain
 
                     Case Camera.EnumCommande.LireAdresseMac
                         If e.CodeHttp = System.Net.HttpStatusCode.OK Then
-                            Dim tabl = Reponse.Split("="c)
                         Else
                             AfficherConnexionCamera()
                             ActiverMenuCamera()

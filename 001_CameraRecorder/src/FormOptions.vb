@@ -20,7 +20,7 @@ Public Class FormOptions
     ''' grid; fewer rows would throw there.
     ''' </summary>
     Private Sub Initialisation()
-        Me.dgvDifferencesTranspondeurManque.RowCount = 10
+        Me.dgvDifferencesTranspondeurManque.RowCount = Parametres.NB_CANAUX
     End Sub
 
     Private Sub AfficherTexteCulture()
@@ -34,7 +34,7 @@ Public Class FormOptions
 
         cCanal.HeaderText = My.Resources.lang.Canaux
         cDifference.HeaderText = My.Resources.lang.Difference & " (ms)"
-        For I = 0 To 9
+        For I = 0 To Parametres.NB_CANAUX - 1
             dgvDifferencesTranspondeurManque.Rows(I).Cells(cCanal.Index).Value = My.Resources.lang.Canal & " " & (I + 1).ToString
         Next
 
@@ -87,7 +87,7 @@ Public Class FormOptions
             End If
 
             chkEnregistrementDifferencesTranspondeurManque.Checked = .EnregistrementDifferencesTranspondeurManque
-            For I = 0 To 9
+            For I = 0 To Parametres.NB_CANAUX - 1
                 ' DifferencesTranspondeurManque needs at least 10 entries.
                 dgvDifferencesTranspondeurManque.Rows(I).Cells(cDifference.Index).Value = .DifferencesTranspondeurManque(I)
             Next
@@ -123,7 +123,7 @@ Public Class FormOptions
                 .EnregistrementTranspondeurManque = 0
             End If
             .EnregistrementDifferencesTranspondeurManque = chkEnregistrementDifferencesTranspondeurManque.Checked
-            For I = 0 To 9
+            For I = 0 To Parametres.NB_CANAUX - 1
                 ' An empty cell is saved as 0.
                 If dgvDifferencesTranspondeurManque.Rows(I).Cells(cDifference.Index).Value IsNot Nothing Then
                     .DifferencesTranspondeurManque(I) = dgvDifferencesTranspondeurManque.Rows(I).Cells(cDifference.Index).Value
