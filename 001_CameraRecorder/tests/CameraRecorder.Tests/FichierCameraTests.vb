@@ -12,14 +12,14 @@ Public Class FichierCameraTests
     Private ReadOnly _Dossier As String = IO.Path.Combine(IO.Path.GetTempPath(), "FichierCameraTests" & Guid.NewGuid().ToString("N"))
     Private ReadOnly _Fichier As String = IO.Path.Combine(_Dossier, "course.cam")
     Private ReadOnly _Debut As New Date(2026, 12, 15, 10, 0, 0)
-    Private ReadOnly _Camera As New FichierCamera
+    Private ReadOnly _FichierCamera As New FichierCamera
 
     Public Sub New()
         IO.Directory.CreateDirectory(_Dossier)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _Camera.Fermer()
+        _FichierCamera.Fermer()
         IO.Directory.Delete(_Dossier, True)
     End Sub
 
@@ -40,9 +40,9 @@ Public Class FichierCameraTests
     End Function
 
     Private Function Ouvrir(Mode As IO.FileMode) As FichierCamera
-        _Camera.Ouvrir(_Fichier, Mode)
-        _Camera.Enregistrer = True
-        Return _Camera
+        _FichierCamera.Ouvrir(_Fichier, Mode)
+        _FichierCamera.Enregistrer = True
+        Return _FichierCamera
     End Function
 
     <Fact>
@@ -213,8 +213,8 @@ Public Class FichierCameraTests
     <Fact>
     Public Sub IndexCorrompu_Refuse()
         IO.File.WriteAllBytes(_Fichier, New Byte(29) {})
-        Assert.Throws(Of IO.InvalidDataException)(Sub() _Camera.Ouvrir(_Fichier, IO.FileMode.OpenOrCreate))
-        Assert.False(_Camera.EstOuvert)
+        Assert.Throws(Of IO.InvalidDataException)(Sub() _FichierCamera.Ouvrir(_Fichier, IO.FileMode.OpenOrCreate))
+        Assert.False(_FichierCamera.EstOuvert)
     End Sub
 
 End Class

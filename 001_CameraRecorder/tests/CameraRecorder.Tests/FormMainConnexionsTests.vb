@@ -13,18 +13,18 @@ Public Class FormMainConnexionsTests
     Private ReadOnly _Dossier As String = IO.Path.Combine(IO.Path.GetTempPath(), "FormMainConnexions" & Guid.NewGuid().ToString("N"))
     Private ReadOnly _PortCamera As Integer = PortLibre()
     Private ReadOnly _PortChronometre As Integer = PortLibre()
-    Private ReadOnly _Camera, _Chronometre, _Paire, _Bouton As Process
+    Private ReadOnly _CameraSimulee, _ChronometreSimule, _Paire, _BoutonSimule As Process
     Private ReadOnly _Fenetre As FormMain
 
     Public Sub New()
         IO.Directory.CreateDirectory(_Dossier)
         LibererPrincipale()
-        _Camera = DemarrerStandIn("camera", "CameraSimulee", _PortCamera & " root secret")
-        _Camera.StandardOutput.ReadLine()
-        _Chronometre = DemarrerStandIn("chronometre", "ChronometreSimule", "tcp " & _PortChronometre)
-        Assert.Equal("pret", _Chronometre.StandardOutput.ReadLine())
+        _CameraSimulee = DemarrerSimule("camera", "CameraSimulee", _PortCamera & " root secret")
+        _CameraSimulee.StandardOutput.ReadLine()
+        _ChronometreSimule = DemarrerSimule("chronometre", "ChronometreSimule", "tcp " & _PortChronometre)
+        Assert.Equal("pret", _ChronometreSimule.StandardOutput.ReadLine())
         _Paire = DemarrerPairePty("/tmp/ttyBoutonFormMain", "/tmp/ttyBoutonFormMainSimule")
-        _Bouton = DemarrerStandIn("boutonpoussoir", "BoutonPoussoirSimule", "/tmp/ttyBoutonFormMainSimule")
+        _BoutonSimule = DemarrerSimule("boutonpoussoir", "BoutonPoussoirSimule", "/tmp/ttyBoutonFormMainSimule")
 
         Dim Reglage As Parametres = Parametres.Lire()
         Reglage.AdresseIp = "127.0.0.1:" & _PortCamera
@@ -65,7 +65,7 @@ Public Class FormMainConnexionsTests
         _Fenetre.Chronometre.FermerConnexion()
         _Fenetre.Chronometre.FermerFichierDonneesRecues()
         _Fenetre.BoutonPoussoir.FermerConnexion()
-        For Each Processus As Process In {_Camera, _Chronometre, _Bouton, _Paire}
+        For Each Processus As Process In {_CameraSimulee, _ChronometreSimule, _BoutonSimule, _Paire}
             Arreter(Processus)
         Next
         LibererPrincipale()
@@ -93,8 +93,8 @@ Public Class FormMainConnexionsTests
 
         ' Une photocellule sur le canal 5 (inactif) est ignorée, un transpondeur sur le canal 1
         ' est enregistré.
-        _Chronometre.StandardInput.WriteLine("photocellule 5")
-        _Chronometre.StandardInput.WriteLine("transpondeur 1 42")
+        _ChronometreSimule.StandardInput.WriteLine("photocellule 5")
+        _ChronometreSimule.StandardInput.WriteLine("transpondeur 1 42")
         Assert.True(Pomper(Function() Enregistrements(_Fenetre, Flag.Transpondeur).Length = 1))
         Assert.Equal(42, Enregistrements(_Fenetre, Flag.Transpondeur)(0).Transpondeur)
         Assert.Empty(Enregistrements(_Fenetre, Flag.Photocellule))
@@ -104,10 +104,10 @@ Public Class FormMainConnexionsTests
         ' le relâchement l'arrête.
         _Fenetre.tsmiEnContinu.PerformClick()
         _Fenetre.FichierCamera.Enregistrer = False
-        _Bouton.StandardInput.WriteLine("appuyer")
+        _BoutonSimule.StandardInput.WriteLine("appuyer")
         Assert.True(Pomper(Function() Enregistrements(_Fenetre, Flag.Signet).Length = 1))
         Assert.True(_Fenetre.FichierCamera.Enregistrer)
-        _Bouton.StandardInput.WriteLine("relacher")
+        _BoutonSimule.StandardInput.WriteLine("relacher")
         Assert.True(Pomper(Function() Not _Fenetre.FichierCamera.Enregistrer))
 
         ' Fenêtre de contrôle : une commande part et sa réponse libère la fenêtre.
@@ -213,7 +213,7 @@ Public Class FormMainConnexionsTests
                                               Dialogue.btAnnuler.PerformClick()
                                           End Sub)
         ' La photocellule suivante est enregistrée comme un passage, sans synchroniser.
-        _Chronometre.StandardInput.WriteLine("photocellule 1")
+        _ChronometreSimule.StandardInput.WriteLine("photocellule 1")
         Assert.True(Pomper(Function() Enregistrements(_Fenetre, Flag.Photocellule).Length = 1))
         Assert.Equal(Synchronisation, _Fenetre.FichierCamera.DateHeureSynchronisation)
     End Sub

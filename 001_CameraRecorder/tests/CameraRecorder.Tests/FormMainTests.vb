@@ -9,7 +9,7 @@ Partial Public Class FormMainTests
     Implements IDisposable
 
     Private ReadOnly _Dossier As String = IO.Path.Combine(IO.Path.GetTempPath(), "FormMainTests" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _Reglages As String = IO.Path.Combine(Fonctions.Fichier.ObtenirRepertoireData(), "Settings.xml")
+    Private ReadOnly _FichierParametres As String = IO.Path.Combine(Fonctions.Fichier.ObtenirRepertoireData(), "Settings.xml")
     Private ReadOnly _Debut As New Date(2026, 12, 15, 10, 0, 0)
     Private ReadOnly _Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
     Private ReadOnly _Fenetre As FormMain
@@ -19,14 +19,14 @@ Partial Public Class FormMainTests
         IO.Directory.CreateDirectory(_Dossier)
         LibererPrincipale()
 
-        Dim Enregistrement As New FichierCamera
-        Enregistrement.Ouvrir(Fichier, IO.FileMode.Create)
-        Enregistrement.Enregistrer = True
-        Enregistrement.EnregistrerImagesRecues(Enumerable.Range(0, 10).Select(
+        Dim Enregistreur As New FichierCamera
+        Enregistreur.Ouvrir(Fichier, IO.FileMode.Create)
+        Enregistreur.Enregistrer = True
+        Enregistreur.EnregistrerImagesRecues(Enumerable.Range(0, 10).Select(
             Function(i) New Camera.ImageRecue(_Debut.AddMilliseconds(100 * i), FichierCameraTests.Jpeg(i))).ToArray())
-        Enregistrement.ModifierSignet(_Debut.AddMilliseconds(200), Flag.Signet)
-        Enregistrement.ModifierSignet(_Debut.AddMilliseconds(700), Flag.Signet)
-        Enregistrement.Fermer()
+        Enregistreur.ModifierSignet(_Debut.AddMilliseconds(200), Flag.Signet)
+        Enregistreur.ModifierSignet(_Debut.AddMilliseconds(700), Flag.Signet)
+        Enregistreur.Fermer()
 
         Dim Reglage As Parametres = Parametres.Lire()
         Reglage.FichierCamera = Fichier
@@ -103,11 +103,11 @@ Partial Public Class FormMainTests
     <Fact>
     Public Sub Quitter_OuiEnregistreLesParametresEtLesColonnes_NonGardeLaFenetre()
         Dim Colonnes As String = IO.Path.Combine(Fonctions.Fichier.ObtenirRepertoireData(), "ColumnsTemplate.xml")
-        IO.File.Delete(_Reglages)
+        IO.File.Delete(_FichierParametres)
 
         RepondreMessage(AddressOf _Fenetre.tsmiQuitter.PerformClick, "No")
         Assert.True(_Fenetre.Visible)
-        Assert.False(IO.File.Exists(_Reglages))
+        Assert.False(IO.File.Exists(_FichierParametres))
 
         RepondreMessage(AddressOf _Fenetre.tsmiQuitter.PerformClick, "Yes")
         Assert.True(_Fenetre.IsDisposed)

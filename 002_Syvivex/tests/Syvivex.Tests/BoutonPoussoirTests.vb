@@ -12,7 +12,7 @@ Public Class BoutonPoussoirTests
         AddHandler Bouton.BoutonAppuye, Sub(s, e) Evenements.Enqueue("Appuye")
         AddHandler Bouton.BoutonRelache, Sub(s, e) Evenements.Enqueue("Relache")
         Try
-            Simule = Outils.DemarrerStandIn("boutonpoussoir", "BoutonPoussoirSimule", "/tmp/ttyBoutonTestSimule")
+            Simule = Outils.DemarrerSimule("boutonpoussoir", "BoutonPoussoirSimule", "/tmp/ttyBoutonTestSimule")
             Bouton.OuvrirConnexion("/tmp/ttyBoutonTest", BoutonPoussoirRS232.EnumMode.Test)
             Assert.True(Bouton.EstConnecte)
 

@@ -12,10 +12,10 @@ Public Class CameraTests
     Private Const MOT_PASSE As String = "secret"
 
     ''' <summary>Démarre la caméra simulée, attend qu'elle écoute et renvoie son adresse.</summary>
-    Private Shared Function DemarrerCamera(ByRef StandIn As Process) As String
+    Private Shared Function DemarrerCamera(ByRef Simule As Process) As String
         Dim Port As Integer = PortLibre()
-        StandIn = DemarrerStandIn("camera", "CameraSimulee", Port & " " & UTILISATEUR & " " & MOT_PASSE)
-        StandIn.StandardOutput.ReadLine()
+        Simule = DemarrerSimule("camera", "CameraSimulee", Port & " " & UTILISATEUR & " " & MOT_PASSE)
+        Simule.StandardOutput.ReadLine()
         Return "127.0.0.1:" & Port
     End Function
 
@@ -37,9 +37,9 @@ Public Class CameraTests
 
     <Fact>
     Public Sub ImagesHorodateesParLaCameraEtDebitsMesures()
-        Dim StandIn As Process = Nothing
+        Dim Simule As Process = Nothing
         Try
-            Dim Camera As New Camera(DemarrerCamera(StandIn), UTILISATEUR, MOT_PASSE)
+            Dim Camera As New Camera(DemarrerCamera(Simule), UTILISATEUR, MOT_PASSE)
             Dim Etats As New List(Of Camera.EnumConnexion)
             Dim Images As New ConcurrentQueue(Of Camera.ImageRecue)
             AddHandler Camera.ConnexionChange, Sub(Sender, e) Etats.Add(Camera.Connexion)
@@ -62,15 +62,15 @@ Public Class CameraTests
             Camera.FermerConnexion()
             Assert.Equal(Camera.EnumConnexion.Deconnecte, Etats.Last())
         Finally
-            Arreter(StandIn)
+            Arreter(Simule)
         End Try
     End Sub
 
     <Fact>
     Public Sub MotPasseFauxEtAdresseMorteDeconnectent()
-        Dim StandIn As Process = Nothing
+        Dim Simule As Process = Nothing
         Try
-            Dim Adresses As String() = {DemarrerCamera(StandIn), "127.0.0.1:" & PortLibre()}
+            Dim Adresses As String() = {DemarrerCamera(Simule), "127.0.0.1:" & PortLibre()}
             For Each Adresse As String In Adresses
                 Dim Camera As New Camera(Adresse, UTILISATEUR, "faux")
                 Dim Etats As New List(Of Camera.EnumConnexion)
@@ -91,15 +91,15 @@ Public Class CameraTests
                 End If
             Next
         Finally
-            Arreter(StandIn)
+            Arreter(Simule)
         End Try
     End Sub
 
     <Fact>
     Public Sub CommandesRepondues()
-        Dim StandIn As Process = Nothing
+        Dim Simule As Process = Nothing
         Try
-            Dim Camera As New Camera(DemarrerCamera(StandIn), UTILISATEUR, MOT_PASSE)
+            Dim Camera As New Camera(DemarrerCamera(Simule), UTILISATEUR, MOT_PASSE)
 
             Assert.Equal(HttpStatusCode.NoContent, Repondre(Camera, Camera.EnumCommande.Zoom, Sub() Camera.EnvoyerCommande(Camera.EnumCommande.Zoom, 5000)).CodeHttp)
 
@@ -110,15 +110,15 @@ Public Class CameraTests
             Assert.Equal("root.Network.eth0.MACAddress", Champs(0))
             Assert.Matches("^([0-9A-F]{2}:){5}[0-9A-F]{2}$", Champs(1))
         Finally
-            Arreter(StandIn)
+            Arreter(Simule)
         End Try
     End Sub
 
     <Fact>
     Public Sub MouvementsDetectesDansLaZoneMobileSeulement()
-        Dim StandIn As Process = Nothing
+        Dim Simule As Process = Nothing
         Try
-            Dim Camera As New Camera(DemarrerCamera(StandIn), UTILISATEUR, MOT_PASSE)
+            Dim Camera As New Camera(DemarrerCamera(Simule), UTILISATEUR, MOT_PASSE)
             Dim Images As New ConcurrentQueue(Of DateTime)
             Dim Detections As New ConcurrentQueue(Of DateTime)
             AddHandler Camera.ImagesRecues, Sub(Sender, e) Images.Enqueue(e.ImagesRecues.Single().DateHeure)
@@ -144,7 +144,7 @@ Public Class CameraTests
 
             Camera.FermerConnexion()
         Finally
-            Arreter(StandIn)
+            Arreter(Simule)
         End Try
     End Sub
 

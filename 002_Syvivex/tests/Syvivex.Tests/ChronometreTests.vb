@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -15,7 +14,7 @@ Public Class ChronometreTests
     Private ReadOnly Etats As New List(Of Systeme.EnumConnexion)
     Private ReadOnly Passages As New List(Of EventArgsPassage)
     Private EtatsRecus As Integer
-    Private StandIn As Process
+    Private Simule As Process
     Private Paire As Process
 
     Public Sub New()
@@ -35,14 +34,14 @@ Public Class ChronometreTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Chronometre.FermerConnexion()
         Chronometre.FermerFichierDonneesRecues()
-        Arreter(StandIn)
+        Arreter(Simule)
         Arreter(Paire)
     End Sub
 
     ''' <summary>Démarre le chronomètre de remplacement et attend qu'il écoute.</summary>
     Private Sub DemarrerChronometre(Arguments As String)
-        StandIn = DemarrerStandIn("chronometre", "ChronometreSimule", Arguments)
-        Assert.Equal("pret", StandIn.StandardOutput.ReadLine())
+        Simule = DemarrerSimule("chronometre", "ChronometreSimule", Arguments)
+        Assert.Equal("pret", Simule.StandardOutput.ReadLine())
     End Sub
 
     Private Sub OuvrirTcp(Port As Integer)
@@ -61,12 +60,12 @@ Public Class ChronometreTests
 
         OuvrirTcp(Port)
         Assert.Equal(1, EtatsRecus)
-        StandIn.StandardInput.WriteLine("photocellule 2")
+        Simule.StandardInput.WriteLine("photocellule 2")
         Assert.True(Attendre(Function() Passages.Count = 1))
         ' Rouvert sans écraser : les lignes déjà reçues restent.
         Chronometre.FermerFichierDonneesRecues()
         Chronometre.OuvrirFichierDonneesRecues(Dossier & "/Log\jour.txt", False)
-        StandIn.StandardInput.WriteLine("transpondeur 3 123")
+        Simule.StandardInput.WriteLine("transpondeur 3 123")
         Assert.True(Attendre(Function() Passages.Count = 2))
 
         With Passages(0)
@@ -85,7 +84,7 @@ Public Class ChronometreTests
         End With
 
         ' Chronomètre arrêté : la liaison est perdue.
-        Arreter(StandIn)
+        Arreter(Simule)
         Assert.True(Attendre(Function() Chronometre.Connexion = Systeme.EnumConnexion.Deconnecte))
         Assert.Equal("ConnexionEnCours Connecte Deconnecte", String.Join(" ", Etats))
 
@@ -110,7 +109,7 @@ Public Class ChronometreTests
 
             Chronometre.OuvrirConnexion(CheminA, Systeme.EnumProtocole.Texte)
             Assert.True(Attendre(Function() Chronometre.Connexion = Systeme.EnumConnexion.Connecte))
-            StandIn.StandardInput.WriteLine("passage 4 45 300")
+            Simule.StandardInput.WriteLine("passage 4 45 300")
             Assert.True(Attendre(Function() Passages.Count = 2))
 
             With Passages(0)
@@ -142,8 +141,8 @@ Public Class ChronometreTests
 
         ' Canal 1 : transpondeur 200 ms après la photocellule, dans le délai. Canal 2 : 500 ms
         ' après, hors délai : la photocellule est transmise avant lui.
-        StandIn.StandardInput.WriteLine("passage 1 7 200")
-        StandIn.StandardInput.WriteLine("passage 2 8 500")
+        Simule.StandardInput.WriteLine("passage 1 7 200")
+        Simule.StandardInput.WriteLine("passage 2 8 500")
         Assert.True(Attendre(Function() Passages.Count = 3))
         Threading.Thread.Sleep(2500) ' fin du délai du canal 1
 

@@ -109,10 +109,10 @@ Public Class HttpTests
 
             ' Un fichier de 3000 octets : 30, 70, 100 % ; la réponse va dans son fichier.
             Etapes.Clear()
-            Dim Fichier As Byte() = Enumerable.Range(0, 3000).Select(Function(I) CByte(I Mod 7)).ToArray()
-            IO.File.WriteAllBytes(FichierDonnees, Fichier)
+            Dim Contenu As Byte() = Enumerable.Range(0, 3000).Select(Function(I) CByte(I Mod 7)).ToArray()
+            IO.File.WriteAllBytes(FichierDonnees, Contenu)
             Requete.Requete("POST", Serveur.Prefixes(0), FichierReponse, FichierDonnees)
-            Assert.Equal(Fichier, Recu)
+            Assert.Equal(Contenu, Recu)
             Assert.Equal(New Integer() {30, 70, 100}, Etapes)
             Assert.Equal("recu", IO.File.ReadAllText(FichierReponse))
 

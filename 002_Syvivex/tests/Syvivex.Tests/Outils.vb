@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Net
 Imports System.Net.Sockets
 
@@ -20,7 +19,7 @@ Public Module Outils
     ''' <summary>
     ''' Démarre stubs/[Dossier]/bin/Debug/net48/[Nom].exe sous Mono, entrée standard redirigée.
     ''' </summary>
-    Public Function DemarrerStandIn(Dossier As String, Nom As String, Arguments As String) As Process
+    Public Function DemarrerSimule(Dossier As String, Nom As String, Arguments As String) As Process
         Dim Info As New ProcessStartInfo("mono", """" & IO.Path.Combine(Racine(), "stubs", Dossier, "bin", "Debug", "net48", Nom & ".exe") & """ " & Arguments)
         Info.UseShellExecute = False
         Info.RedirectStandardInput = True
