@@ -10,7 +10,7 @@ Public Class Installer
     Public Sub New()
         MyBase.New()
 
-        AddHandler AfterInstall, AddressOf Rule_AfterInstall
+        AddHandler AfterInstall, AddressOf Installer_AfterInstall
     End Sub
 
     ''' <summary>
@@ -23,18 +23,17 @@ Public Class Installer
         End Using
     End Sub
 
-    Private Sub Rule_AfterInstall(sender As Object, e As InstallEventArgs)
+    Private Sub Installer_AfterInstall(sender As Object, e As InstallEventArgs)
 
 #If DEBUG Then
         ' A debug build waits here for a debugger to attach; a release build runs unattended.
-        Dim deb As String = Process.GetCurrentProcess().Id
-        MessageBox.Show("Attente debugger... Processus=" & deb, "Debug")
+        MessageBox.Show("Attente debugger... Processus=" & Process.GetCurrentProcess().Id, "Debug")
 #End If
 
-        Dim processFW As New Process
-        processFW.StartInfo.FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe")
-        processFW.StartInfo.UseShellExecute = False
-        processFW.StartInfo.CreateNoWindow = True
+        Dim Commande As New Process
+        Commande.StartInfo.FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "netsh.exe")
+        Commande.StartInfo.UseShellExecute = False
+        Commande.StartInfo.CreateNoWindow = True
         For Each para As DictionaryEntry In Context.Parameters
             ' Context.Parameters stores its keys in lowercase, so the match has to ignore case.
             ' APP9 also matches here and gets firewall rules.
@@ -49,15 +48,15 @@ Public Class Installer
                     ' removes both the inbound and outbound rule. The rule name is the file name
                     ' without its extension, so "C:\A\Tool.exe" and "C:\B\Tool.exe" share the name
                     ' "Tool", and the second delete removes the first one's rules.
-                    processFW.StartInfo.Arguments = "advfirewall firewall delete rule name=""" & myName & """"
-                    processFW.Start()
-                    processFW.WaitForExit()
-                    processFW.StartInfo.Arguments = "advfirewall firewall add rule name=""" & myName & """ dir=in action=allow program=""" & myFileName & """ profile=any"
-                    processFW.Start()
-                    processFW.WaitForExit()
-                    processFW.StartInfo.Arguments = "advfirewall firewall add rule name=""" & myName & """ dir=out action=allow program=""" & myFileName & """ profile=any"
-                    processFW.Start()
-                    processFW.WaitForExit()
+                    Commande.StartInfo.Arguments = "advfirewall firewall delete rule name=""" & myName & """"
+                    Commande.Start()
+                    Commande.WaitForExit()
+                    Commande.StartInfo.Arguments = "advfirewall firewall add rule name=""" & myName & """ dir=in action=allow program=""" & myFileName & """ profile=any"
+                    Commande.Start()
+                    Commande.WaitForExit()
+                    Commande.StartInfo.Arguments = "advfirewall firewall add rule name=""" & myName & """ dir=out action=allow program=""" & myFileName & """ profile=any"
+                    Commande.Start()
+                    Commande.WaitForExit()
                     ' An empty AutoUpdate.txt is created next to the program, and any existing
                     ' file is truncated. The name check is case-sensitive.
                     If myName.StartsWith("Elite") Then IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(myFileName), "AutoUpdate.txt"), "")
@@ -66,21 +65,21 @@ Public Class Installer
 
             End If
         Next
-        processFW.Dispose()
+        Commande.Dispose()
 
-        processFW = New Process
-        processFW.StartInfo.FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "sc.exe")
-        processFW.StartInfo.UseShellExecute = False
-        processFW.StartInfo.CreateNoWindow = True
+        Commande = New Process
+        Commande.StartInfo.FileName = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "sc.exe")
+        Commande.StartInfo.UseShellExecute = False
+        Commande.StartInfo.CreateNoWindow = True
 
         ' sc.exe exit codes are ignored, so stopping or deleting a service that doesn't exist has
         ' no effect.
-        processFW.StartInfo.Arguments = "stop ""MyDecoder"""
-        processFW.Start()
-        processFW.WaitForExit()
-        processFW.StartInfo.Arguments = "delete ""MyDecoder"""
-        processFW.Start()
-        processFW.WaitForExit()
+        Commande.StartInfo.Arguments = "stop ""MyDecoder"""
+        Commande.Start()
+        Commande.WaitForExit()
+        Commande.StartInfo.Arguments = "delete ""MyDecoder"""
+        Commande.Start()
+        Commande.WaitForExit()
         Try
             IO.Directory.Delete(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFilesX86), "Syvivex"), True)
         Catch ex As Exception
@@ -90,40 +89,40 @@ Public Class Installer
             Dim myFileName As String = Context.Parameters("APP9")
             Dim myName As String = IO.Path.GetFileNameWithoutExtension(myFileName)
             Try
-                processFW.StartInfo.Arguments = "stop ""MyDecoder"""
-                processFW.Start()
-                processFW.WaitForExit()
-                processFW.StartInfo.Arguments = "delete ""MyDecoder"""
-                processFW.Start()
-                processFW.WaitForExit()
+                Commande.StartInfo.Arguments = "stop ""MyDecoder"""
+                Commande.Start()
+                Commande.WaitForExit()
+                Commande.StartInfo.Arguments = "delete ""MyDecoder"""
+                Commande.Start()
+                Commande.WaitForExit()
 
                 ' The service is stopped and deleted before its executable is overwritten, because
                 ' a running service keeps that file open.
-                processFW.StartInfo.Arguments = "stop """ & myName & """"
-                processFW.Start()
-                processFW.WaitForExit()
-                processFW.StartInfo.Arguments = "delete """ & myName & """"
-                processFW.Start()
-                processFW.WaitForExit()
+                Commande.StartInfo.Arguments = "stop """ & myName & """"
+                Commande.Start()
+                Commande.WaitForExit()
+                Commande.StartInfo.Arguments = "delete """ & myName & """"
+                Commande.Start()
+                Commande.WaitForExit()
 
                 IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(myFileName))
                 Dim NewFile As New System.IO.FileStream(myFileName, IO.FileMode.Create)
                 EcrireData(NewFile)
                 NewFile.Close()
 
-                processFW.StartInfo.Arguments = "create """ & myName & """ binPath=""" & myFileName & """ start=auto"
-                processFW.Start()
-                processFW.WaitForExit()
-                processFW.StartInfo.Arguments = "start """ & myName & """"
-                processFW.Start()
-                processFW.WaitForExit()
+                Commande.StartInfo.Arguments = "create """ & myName & """ binPath=""" & myFileName & """ start=auto"
+                Commande.Start()
+                Commande.WaitForExit()
+                Commande.StartInfo.Arguments = "start """ & myName & """"
+                Commande.Start()
+                Commande.WaitForExit()
             Catch ex As Exception
                 ' Without its service the installation has failed: the error goes to the installer,
                 ' which rolls it back.
                 Throw New InstallException(ex.Message, ex)
             End Try
         End If
-        processFW.Dispose()
+        Commande.Dispose()
 
     End Sub
 

@@ -152,12 +152,12 @@ Public Class HTTP
         Set(ByVal Valeur As Double)
             ' Valeur is a fraction from 0 to 1. It is rounded to one decimal before scaling, so
             ' only steps of 10 are reported: 0.437 gives 0.4, which gives 40.
-            Dim ValeurTampon As Integer = CInt(Math.Round(Valeur, 1) * 100I)
+            Dim Pourcentage As Integer = CInt(Math.Round(Valeur, 1) * 100I)
 
             ' The event fires only on a change. Because the field starts each request at 0, a 0%
             ' step is never reported.
-            If _Progression <> ValeurTampon Then
-                _Progression = ValeurTampon
+            If _Progression <> Pourcentage Then
+                _Progression = Pourcentage
                 RaiseEvent ProgressionTransfert(Me, New ProgressionEventArgs(_Progression))
             End If
         End Set
@@ -214,7 +214,7 @@ Public Class HTTP
     End Sub
 
     ''' <summary>
-    ''' Exécute une requête de transfert en spécifiant une arrayde données.
+    ''' Exécute une requête de transfert en spécifiant un tableau de données.
     ''' </summary>
     ''' <param name="Methode">Méthode du protocole HTTP (GET, POST, PUT, DELETE, etc.).</param>
     ''' <param name="Url">Adresse du site internet à joindre.</param>
@@ -246,7 +246,7 @@ Public Class HTTP
     End Sub
 
     ''' <summary>
-    ''' Exécute une requête de transfert en spécifiant une arrayde données.
+    ''' Exécute une requête de transfert en spécifiant un tableau de données.
     ''' </summary>
     ''' <param name="Methode">Méthode du protocole HTTP (GET, POST, PUT, DELETE, etc.).</param>
     ''' <param name="Url">Adresse du site internet à joindre.</param>
@@ -307,7 +307,6 @@ Public Class HTTP
         Dim I As Integer
         Dim Lecture As Integer
         Dim TailleTransfert As Integer
-        Dim Position As Integer
         Dim HttpRequest As HttpWebRequest = Nothing
         Dim HttpResponse As HttpWebResponse = Nothing
         Dim FluxDonnees As Stream = Nothing
@@ -375,7 +374,7 @@ Public Class HTTP
                         TailleTransfert += Lecture
 
                         ' Calcule la progression du transfert
-                        Progression = CType(TailleTransfert, Double) / CType(_Donnees.Length, Double)
+                        Progression = TailleTransfert / _Donnees.Length
 
                         ' After a cancellation, fewer bytes than ContentLength have been written.
                         ' Closing the request stream then throws, the exception is caught below,
@@ -400,7 +399,7 @@ Public Class HTTP
                         TailleTransfert += Lecture
 
                         ' Calcule la progression du transfert
-                        Progression = CType(TailleTransfert, Double) / CType(FichierDonnees.Length, Double)
+                        Progression = TailleTransfert / FichierDonnees.Length
 
                         If _AnnulerTransfert Then
                             Exit While
@@ -435,7 +434,6 @@ Public Class HTTP
                         ' Création du flux de réponse afin de les récupéré
                         FluxReponse = HttpResponse.GetResponseStream()
 
-                        Position = 0
                         TailleTransfert = 0
                         ' ## Téléchargement depuis le serveur ## 
                         ' Lecture de la réponse du serveur 
@@ -457,7 +455,7 @@ Public Class HTTP
 
                             ' Calcule la progression du transfert 
                             If HttpResponse.ContentLength > 0 Then
-                                Progression = CType(TailleTransfert, Double) / CType(HttpResponse.ContentLength, Double)
+                                Progression = TailleTransfert / HttpResponse.ContentLength
                             End If
                             If _AnnulerTransfert Then
                                 Exit While

@@ -278,7 +278,6 @@ Namespace Fonctions
     ''' <param name="TailleImpression">Taille du feuillet à imprimer.</param>
     ''' <param name="UniteCm">Retourne une valeur indiquant si la taille du feuillet est en cm (sinon convertie en pouce).</param>
     Public Shared Function ObtenirTaillePixel(ByVal Resolution As Integer, ByVal TailleImpression As SizeF, ByVal UniteCm As Boolean) As Size
-        Dim TaillePixel As Size
         Dim Echelle As Single
 
         If UniteCm Then
@@ -289,11 +288,9 @@ Namespace Fonctions
             Echelle = 1
         End If
 
-        TaillePixel = New Size(
+        Return New Size(
             CInt(Resolution * (TailleImpression.Width / Echelle)),
             CInt(Resolution * (TailleImpression.Height / Echelle)))
-
-        Return TaillePixel
     End Function
 
     ''' <summary>
@@ -303,7 +300,6 @@ Namespace Fonctions
     ''' <param name="TaillePixel">Taille du feuillet en pixel.</param>
     ''' <param name="UniteCm">Retourne une valeur indiquant si la taille du feuillet est en cm (sinon convertie en pouce).</param>
     Public Shared Function ObtenirTailleImpression(ByVal Resolution As Integer, ByVal TaillePixel As Size, ByVal UniteCm As Boolean) As SizeF
-        Dim TailleImpression As SizeF
         Dim Echelle As Single
 
         If UniteCm Then
@@ -314,11 +310,9 @@ Namespace Fonctions
 
         ' The inverse of ObtenirTaillePixel: 1181 px at 300 DPI gives 3.937 in, which is about
         ' 10.0 cm.
-        TailleImpression = New SizeF(
+        Return New SizeF(
             CSng(TaillePixel.Width / Resolution * Echelle),
             CSng(TaillePixel.Height / Resolution * Echelle))
-
-        Return TailleImpression
     End Function
 
     ''' <summary>
@@ -381,7 +375,7 @@ Namespace Fonctions
             End If
         End If
 
-        ' ImageCopier = Nouvelle image redimensionner
+        ' ImageCopie = Nouvelle image redimensionner
         ' Graphics.FromImage throws for indexed pixel formats, such as an 8-bit GIF, so such an
         ' image is copied in 32 bits.
         ImageCopie = New Bitmap(Dimension.Width, Dimension.Height, If((Bitmap.PixelFormat And PixelFormat.Indexed) <> 0, PixelFormat.Format32bppArgb, Bitmap.PixelFormat))

@@ -25,7 +25,7 @@ Public Class Langue
         ' Languages are the names of folders that hold satellite "*.resources.dll" files, plus
         ' "en". Each name appears once.
         Dim I As Integer
-        Dim Dossier As String()
+        Dim Fichiers As String()
         Dim NomLangue As String
         Dim ListeLangue As New List(Of String)
 
@@ -33,12 +33,12 @@ Public Class Langue
         ListeLangue.Add("en")
 
         ' Récupère tous les dossiers qui se retrouve dans le dossier de l'application
-        Dossier = Directory.GetFiles(My.Application.Info.DirectoryPath, "*.resources.dll", SearchOption.AllDirectories)
+        Fichiers = Directory.GetFiles(My.Application.Info.DirectoryPath, "*.resources.dll", SearchOption.AllDirectories)
 
         ' Boucle dans tous les dossiers pour trouver les langues
-        For I = 0 To Dossier.Length - 1
+        For I = 0 To Fichiers.Length - 1
             ' Récupère le nom du dossier
-            NomLangue = Path.GetFileName(Path.GetDirectoryName(Dossier(I)))
+            NomLangue = Path.GetFileName(Path.GetDirectoryName(Fichiers(I)))
 
             ' Ajoute la langue si elle ne l'est pas déjà
             If Not ListeLangue.Contains(NomLangue) Then ListeLangue.Add(NomLangue)
