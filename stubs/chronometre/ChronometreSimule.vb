@@ -1,6 +1,6 @@
 ' Tient lieu du système de chronométrage (décodeur de photocellules et de transpondeurs) auquel
 ' CameraRecorder se connecte par Syvivex.Chronometre.Systeme : il parle le protocole Texte décrit
-' dans 002_Syvivex/src/Chronometre/Systeme.vb, sur 127.0.0.1:[port] (serveur TCP) ou sur une ligne
+' dans Syvivex/src/Chronometre/Systeme.vb, sur 127.0.0.1:[port] (serveur TCP) ou sur une ligne
 ' série (un bout d'une paire socat, ouvert avec LD_PRELOAD=stubs/serial/libptyioctl.so).
 '
 ' Ligne de commande : ChronometreSimule.exe (tcp [port] | serie [chemin]) [course] [commande]...
